@@ -284,8 +284,9 @@ namespace TestProvider
 
         public static void RTF_to_HTML(string rtf, out string html)
         {
-            RTF2HTML.ConverterClass converter = new RTF2HTML.ConverterClass();
-            html = "1";
+            RTF2HTMLv7 converter = new RTF2HTMLv7();
+            converter.RTF_Text = rtf;
+            html = converter.ConvertRTF();
         }
     }
 
