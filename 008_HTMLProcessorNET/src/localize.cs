@@ -5,10 +5,11 @@ namespace HTMLProcessorNET
     public class localize
     {
         /// <summary>
-        /// Writes nothing; both doc and msg are ignored, so callers get no output.
+        /// Writes msg to doc's message output.
         /// </summary>
         public static void tidy_out(TidyDocImpl doc, String msg)
         {
+            doc.MessageOutput.Write(msg);
         }
     }
 }
