@@ -85,5 +85,7 @@ namespace IxdaBex {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809348)]
         public virtual extern bool Hide();
+        
+        public virtual extern event __clsMELTEDORWaitProgress_ButtonClickEventHandler ButtonClick;
     }
 }
