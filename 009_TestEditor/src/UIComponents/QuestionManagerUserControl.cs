@@ -108,6 +108,11 @@ namespace TestEditor.UIComponents
         /// </summary>
         private void currentQuestionToolStripComboBox_TextChanged(object sender, EventArgs e)
         {
+            // Mono raises TextChanged with the old text before the new one, and with "" when the
+            // shown item is removed; only a number of one of the questions is acted on.
+            int number;
+            if (!int.TryParse(currentQuestionToolStripComboBox.Text, out number) || number < 1 || number > Variant.QuestionList.Count)
+                return;
             if (!(Variant.QuestionList.Count > questionBefore && questionBefore >= 0))
                 questionBefore = QuestionPresent;
 
