@@ -91,7 +91,8 @@ namespace TestEditor
 		void showTest(TestProvider provider)
 		{
 			testProvider = provider;
-			variantTabControl.TabPages.Clear();
+			while (variantTabControl.TabPages.Count > 0)
+				variantTabControl.TabPages[0].Dispose();
 			foreach (Variant variant in testProvider.VariantList)
 				showVariant(variant);
 		}
