@@ -91,6 +91,8 @@ namespace TestEditor
 		void showTest(TestProvider provider)
 		{
 			testProvider = provider;
+			// Mono fails to remove a tab page that holds the focus.
+			variantTabControl.Focus();
 			while (variantTabControl.TabPages.Count > 0)
 				variantTabControl.TabPages[0].Dispose();
 			foreach (Variant variant in testProvider.VariantList)

@@ -77,6 +77,10 @@ public class EditorTests : IDisposable
     [Fact]
     public void NewTestHasOneVariantWithOneEmptyQuestion()
     {
+        Type("old", "1", "1", "1");
+        Get<RichTextBox>(Page.QuestionEditUserControl, "mainRichTextBox").Focus();
+        Application.DoEvents();
+        form.NewTest();
         Assert.Single(form.TestProvider.VariantList);
         Assert.Same(form.TestProvider.LastVariant, Page.QuestionManagerUserControl.Variant);
         Assert.Single(Page.QuestionManagerUserControl.Variant.QuestionList);
@@ -178,6 +182,10 @@ public class EditorTests : IDisposable
         Directory.Delete(dir, true);
     }
 
+}
+
+public class RuleTests
+{
     [Fact]
     public void ValidateManagerRules()
     {
