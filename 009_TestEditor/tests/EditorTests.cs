@@ -36,15 +36,15 @@ public class EditorTests : IDisposable
         return (T)owner.GetType().GetField(field, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(owner);
     }
 
+    // Calls a handler; with a text, first types it into the handler's field and calls its
+    // Validating handler, answering whether the text was accepted.
     static bool Call(object owner, string handler, string text = null)
     {
         var args = new CancelEventArgs();
-        object sender = text == null ? null : Get<ToolStripItem>(owner, handler.Substring(0, handler.IndexOf('_')));
-        if (sender != null)
-            ((ToolStripItem)sender).Text = text;
-        ParameterInfo[] p = owner.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance).GetParameters();
+        if (text != null)
+            Get<ToolStripItem>(owner, handler.Substring(0, handler.IndexOf('_'))).Text = text;
         owner.GetType().GetMethod(handler, BindingFlags.NonPublic | BindingFlags.Instance)
-            .Invoke(owner, new object[] { sender, p[1].ParameterType == typeof(CancelEventArgs) ? args : EventArgs.Empty });
+            .Invoke(owner, new object[] { null, text != null ? args : EventArgs.Empty });
         return !args.Cancel;
     }
 
