@@ -419,10 +419,10 @@ Public Class Form1
             cmbsize.Items.Add(j)
         Next j
         cmbsize.SelectedText = "12"
-        Dim pth As String = Application.StartupPath.ToLower
+        Dim pth As String = Application.StartupPath
         ' Ensures a separator before the file name whatever form StartupPath takes.
-        If Not pth.EndsWith("\") Then
-            pth = pth & "\"
+        If Not pth.EndsWith(IO.Path.DirectorySeparatorChar) Then
+            pth = pth & IO.Path.DirectorySeparatorChar
         End If
         rtf1.LoadFile(pth & "ReadMe.rtf")
         cmdrtf.BackColor = ColorTranslator.FromOle(&HE0E0E0)
