@@ -259,11 +259,11 @@ Module modTheme
                 ' first apply theme based on the theme-aware controls
                 Select Case eButtonTheme
                     Case Sender.ButtonTheme.Blue
-                        eButtonColor = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
+                        eButtonColor = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
                     Case Sender.ButtonTheme.Gray
                         eOfficeStyle = DevComponents.DotNetBar.eDotNetBarStyle.OfficeXP
                     Case Sender.ButtonTheme.Orange
-                        eButtonColor = DevComponents.DotNetBar.eButtonColor.BlueWithBackground
+                        eButtonColor = DevComponents.DotNetBar.eButtonColor.OrangeWithBackground
                 End Select
 
                 ' apply the main Form theme
@@ -362,3 +362,74 @@ Module modTheme
     End Sub
 
 End Module
+
+''' <summary>
+''' The COM-visible entry: opens the send wizard and hands back what the user set up in it.
+''' </summary>
+<ComClass(Sender.ClassId, Sender.InterfaceId, Sender.EventsId)> _
+Public NotInheritable Class Sender
+
+    Public Const ClassId As String = "3848FB9D-D3AF-4967-AB40-37B2CC08B2C3"
+    Public Const InterfaceId As String = "2E32E57B-84EE-4785-9F88-CC999F1CE884"
+    Public Const EventsId As String = "5F21D089-E295-40DC-8F4E-8C34C4A4371A"
+
+    Public Enum ButtonTheme
+        [Default]
+        Blue
+        Orange
+        Gray
+    End Enum
+
+    Private WithEvents wizard As frmSendWizard
+    Private oEmailMessage As EmailMessage
+    Private oFTPSession As FTPSession
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Property ThemeBackColor As Color = Color.Transparent
+    Public Property ThemeHeaderBackColor As Color = Color.Transparent
+    Public Property Theme As ButtonTheme
+
+    Public ReadOnly Property EmailMessage() As EmailMessage
+        Get
+            Return oEmailMessage
+        End Get
+    End Property
+
+    Public ReadOnly Property FTPSession() As FTPSession
+        Get
+            Return oFTPSession
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Shows the wizard (with the configuration file, when one is given); True when the user
+    ''' confirmed it, then EmailMessage and FTPSession hold what the active parts built.
+    ''' </summary>
+    Public Function ShowWizard(Optional ByVal sConfigFile As String = Nothing) As Boolean
+        oEmailMessage = Nothing
+        oFTPSession = Nothing
+        wizard = New frmSendWizard
+        Try
+            wizard_LoadDefaults()
+            If Not String.IsNullOrEmpty(sConfigFile) Then wizard.LoadConfig(sConfigFile)
+            InheritTheme(wizard, ThemeBackColor, ThemeHeaderBackColor, Theme)
+            If wizard.ShowDialog() <> DialogResult.OK Then Return False
+            If wizard.chkUseEmailNotification.Checked Then oEmailMessage = wizard.GetEmailMessage()
+            If wizard.chkUseFTP.Checked Then oFTPSession = wizard.GetFTPSession()
+            Return True
+        Finally
+            wizard.Dispose()
+        End Try
+    End Function
+
+    Private Sub wizard_LoadDefaults() Handles wizard.LoadDefaults
+        wizard.IntegerInputPort.Value = 25
+        wizard.IntegerInputThrottleRate.Value = 500
+        wizard.cbTransferType.SelectedIndex = 0
+        wizard.cbFileExistsAction.SelectedIndex = 0
+    End Sub
+
+End Class

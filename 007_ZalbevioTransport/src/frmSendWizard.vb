@@ -84,16 +84,16 @@ Partial Friend NotInheritable Class frmSendWizard
                             chkDeleteLocalFiles.Checked = (StrComp(sndFilesNode.Attributes("DeleteLocalFiles").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                         End If
                         If sndFilesNode.HasAttribute("ZipCompress") Then
-                            chkZipFiles.Checked = (StrComp(sndFilesNode.Attributes("ZipCompress").Value, Boolean.TrueString, CompareMethod.Text) = 0)
+                            chkZipAttachment.Checked = (StrComp(sndFilesNode.Attributes("ZipCompress").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                         End If
                         If sndFilesNode.HasAttribute("SingleZipFile") Then
                             rdoSingleZipFile.Checked = (StrComp(sndFilesNode.Attributes("SingleZipFile").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                         End If
                         If sndFilesNode.HasAttribute("SingleZipFileName") Then
-                            txtSingleZipFile.Text = DirectCast(sndFilesNode.Attributes("SingleZipFileName").Value, String)
+                            txtZipFileName.Text = DirectCast(sndFilesNode.Attributes("SingleZipFileName").Value, String)
                         End If
                         If sndFilesNode.HasAttribute("ZipEncrypt") Then
-                            chkEncryptZip.Checked = (StrComp(sndFilesNode.Attributes("ZipEncrypt").Value, Boolean.TrueString, CompareMethod.Text) = 0)
+                            chkZipPassword.Checked = (StrComp(sndFilesNode.Attributes("ZipEncrypt").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                         End If
                         If sndFilesNode.HasAttribute("ZipPassword") Then
                             txtZipPassword.Text = DirectCast(sndFilesNode.Attributes("ZipPassword").Value, String)
@@ -109,8 +109,8 @@ Partial Friend NotInheritable Class frmSendWizard
 
                         For Each subNode In sndFilesNode.ChildNodes
                             If StrComp(subNode.Name, "SendFile", CompareMethod.Text) = 0 Then
-                                lstFiles.Items.Add(subNode.InnerText, subNode.InnerText, 0)
-                                lstFiles.Items(lstFiles.Items.Count - 1).ToolTipText = lstFiles.Items(lstFiles.Items.Count - 1).Text
+                                lvFiles.Items.Add(subNode.InnerText, subNode.InnerText, 0)
+                                lvFiles.Items(lvFiles.Items.Count - 1).ToolTipText = lvFiles.Items(lvFiles.Items.Count - 1).Text
                             End If
                         Next
                     End If
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class frmSendWizard
                         If chkUseEmailNotification.Checked Then
                             subNode = DirectCast(emailSettingsNode.SelectSingleNode("EmailToList"), System.Xml.XmlElement)
                             If subNode IsNot Nothing Then
-                                txtEmailToList.Text = subNode.InnerText
+                                txtTo.Text = subNode.InnerText
                             End If
                             subNode = DirectCast(emailSettingsNode.SelectSingleNode("EmailFrom"), System.Xml.XmlElement)
                             If subNode IsNot Nothing Then
@@ -136,7 +136,7 @@ Partial Friend NotInheritable Class frmSendWizard
                             End If
                             subNode = DirectCast(emailSettingsNode.SelectSingleNode("EmailBody"), System.Xml.XmlElement)
                             If subNode IsNot Nothing Then
-                                ctlDefaultBody.RichTextBox.Rtf = subNode.InnerText
+                                RichTextEditor1.RichTextBox.Rtf = subNode.InnerText
                             End If
                             subNode = DirectCast(emailSettingsNode.SelectSingleNode("SMTPSettings"), System.Xml.XmlElement)
                             If subNode IsNot Nothing Then
@@ -144,30 +144,30 @@ Partial Friend NotInheritable Class frmSendWizard
                                     txtSMTPServer.Text = DirectCast(subNode.Attributes("Server").Value, String)
                                 End If
                                 If subNode.HasAttribute("Port") Then
-                                    nudPort.Value = CInt(Val(subNode.Attributes("Port").Value))
+                                    IntegerInputPort.Value = CInt(Val(subNode.Attributes("Port").Value))
                                 End If
                                 If subNode.HasAttribute("UseDefaultCredentials") Then
-                                    chkUseDefaultCreds.Checked = (StrComp(subNode.Attributes("UseDefaultCredentials").Value, Boolean.TrueString, CompareMethod.Text) = 0)
+                                    chkUseDefaultCredentials.Checked = (StrComp(subNode.Attributes("UseDefaultCredentials").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                                 End If
                                 If subNode.HasAttribute("SSL") Then
-                                    chkUseSSL.Checked = (StrComp(subNode.Attributes("SSL").Value, Boolean.TrueString, CompareMethod.Text) = 0)
+                                    chkEnableSSL.Checked = (StrComp(subNode.Attributes("SSL").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                                 End If
                                 If subNode.HasAttribute("Username") Then
-                                    txtSMTPUser.Text = DirectCast(subNode.Attributes("Username").Value, String)
+                                    txtUserName.Text = DirectCast(subNode.Attributes("Username").Value, String)
                                 End If
                                 If subNode.HasAttribute("Password") Then
-                                    txtSMTPPassword.Text = DirectCast(subNode.Attributes("Password").Value, String)
+                                    txtPassword.Text = DirectCast(subNode.Attributes("Password").Value, String)
                                     If subNode.HasAttribute("EncryptedPassword") Then
                                         If StrComp(subNode.Attributes("EncryptedPassword").Value, Boolean.TrueString, CompareMethod.Text) = 0 Then
-                                            txtSMTPPassword.Text = m_TripleDES.HexToAscii(m_TripleDES.Decrypt(txtSMTPPassword.Text, "KEYPART1", "KEYPART2", "KEYPART3")).Trim
-                                            If InStr(txtSMTPPassword.Text, Microsoft.VisualBasic.ControlChars.NullChar) > 0 Then
-                                                txtSMTPPassword.Text = txtSMTPPassword.Text.Substring(0, txtSMTPPassword.Text.IndexOf(Microsoft.VisualBasic.ControlChars.NullChar))
+                                            txtPassword.Text = m_TripleDES.HexToAscii(m_TripleDES.Decrypt(txtPassword.Text, "KEYPART1", "KEYPART2", "KEYPART3")).Trim
+                                            If InStr(txtPassword.Text, Microsoft.VisualBasic.ControlChars.NullChar) > 0 Then
+                                                txtPassword.Text = txtPassword.Text.Substring(0, txtPassword.Text.IndexOf(Microsoft.VisualBasic.ControlChars.NullChar))
                                             End If
                                         End If
                                     End If
                                 End If
                                 If subNode.HasAttribute("ThrottleRate") Then
-                                    nudThrottle.Value = CInt(Val(subNode.Attributes("ThrottleRate").Value))
+                                    IntegerInputThrottleRate.Value = CInt(Val(subNode.Attributes("ThrottleRate").Value))
                                 End If
                             End If
                         End If
@@ -180,10 +180,10 @@ Partial Friend NotInheritable Class frmSendWizard
                         End If
                         If chkUseFTP.Checked Then
                             If ftpSettingsNode.HasAttribute("ServerAddress") Then
-                                txtFtpServerAddress.Text = "ftp://" & DirectCast(ftpSettingsNode.Attributes("ServerAddress").Value, String)
+                                txtServerAddress.Text = "ftp://" & DirectCast(ftpSettingsNode.Attributes("ServerAddress").Value, String)
                             End If
                             If ftpSettingsNode.HasAttribute("TargetDirectory") Then
-                                txtFtpTargetDir.Text = DirectCast(ftpSettingsNode.Attributes("TargetDirectory").Value, String)
+                                txtTargetDirectory.Text = DirectCast(ftpSettingsNode.Attributes("TargetDirectory").Value, String)
                             End If
                             If ftpSettingsNode.HasAttribute("UserName") Then
                                 txtFtpUsername.Text = DirectCast(ftpSettingsNode.Attributes("UserName").Value, String)
@@ -201,26 +201,26 @@ Partial Friend NotInheritable Class frmSendWizard
                             End If
                             If ftpSettingsNode.HasAttribute("TransferType") Then
                                 If CInt(Val(ftpSettingsNode.Attributes("TransferType").Value)) > -1 Then
-                                    If CInt(Val(ftpSettingsNode.Attributes("TransferType").Value)) < cmbFTPTransferType.Items.Count Then
-                                        cmbFTPTransferType.SelectedIndex = CInt(Val(ftpSettingsNode.Attributes("TransferType").Value))
+                                    If CInt(Val(ftpSettingsNode.Attributes("TransferType").Value)) < cbTransferType.Items.Count Then
+                                        cbTransferType.SelectedIndex = CInt(Val(ftpSettingsNode.Attributes("TransferType").Value))
                                     End If
                                 End If
                             End If
                             If ftpSettingsNode.HasAttribute("FileExists") Then
                                 If CInt(Val(ftpSettingsNode.Attributes("FileExists").Value)) > -1 Then
-                                    If CInt(Val(ftpSettingsNode.Attributes("FileExists").Value)) < cmbFTPFileExists.Items.Count Then
-                                        cmbFTPFileExists.SelectedIndex = CInt(Val(ftpSettingsNode.Attributes("FileExists").Value))
+                                    If CInt(Val(ftpSettingsNode.Attributes("FileExists").Value)) < cbFileExistsAction.Items.Count Then
+                                        cbFileExistsAction.SelectedIndex = CInt(Val(ftpSettingsNode.Attributes("FileExists").Value))
                                     End If
                                 End If
                             End If
                             If ftpSettingsNode.HasAttribute("UseMaxFileSize") Then
-                                chkFtpUseMaxFileSize.Checked = (StrComp(ftpSettingsNode.Attributes("UseMaxFileSize").Value, Boolean.TrueString, CompareMethod.Text) = 0)
+                                chkMaxFileSize.Checked = (StrComp(ftpSettingsNode.Attributes("UseMaxFileSize").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                             End If
                             If ftpSettingsNode.HasAttribute("MaxFileSize") Then
-                                nudFtpMaxFileSize.Value = CInt(Val(ftpSettingsNode.Attributes("MaxFileSize").Value))
+                                DoubleInputMaxFileSize.Value = CInt(Val(ftpSettingsNode.Attributes("MaxFileSize").Value))
                             End If
                             If ftpSettingsNode.HasAttribute("FileLockTimeout") Then
-                                nudFtpFileLockTimeout.Value = CInt(Val(ftpSettingsNode.Attributes("FileLockTimeout").Value))
+                                DoubleInputFileLockTimeOut.Value = CInt(Val(ftpSettingsNode.Attributes("FileLockTimeout").Value))
                             End If
                         End If
                     End If
@@ -234,7 +234,7 @@ Partial Friend NotInheritable Class frmSendWizard
         Catch ex As Exception
             Dim ex1 As New MELTEDORException.clsException
             If Not (String.IsNullOrEmpty(My.Settings.ApplicationName)) Then ex1.ApplicationName = My.Settings.ApplicationName
-            If (ENABLE_UI_EX_LVL = True) Then
+            If (UseExceptionDialogs = True) Then
                 ex1.DisplayException(ex, True, MELTEDORException.ExceptionTypes.General, False, Nothing, False, Nothing)
             Else
                 ex1.WriteToEventLog(ex, EventLogEntryType.Error)
@@ -311,17 +311,17 @@ Partial Friend NotInheritable Class frmSendWizard
             xw.WriteStartElement("SendFiles")
             xw.WriteAttributeString("PatternFolder", txtPatternFolder.Text)
             xw.WriteAttributeString("PatternFilter", txtFileMask.Text)
-            xw.WriteAttributeString("ZipCompress", chkZipFiles.Checked.ToString)
+            xw.WriteAttributeString("ZipCompress", chkZipAttachment.Checked.ToString)
             xw.WriteAttributeString("SingleZipFile", rdoSingleZipFile.Checked.ToString)
-            xw.WriteAttributeString("SingleZipFileName", txtSingleZipFile.Text)
-            xw.WriteAttributeString("ZipEncrypt", chkEncryptZip.Checked.ToString)
+            xw.WriteAttributeString("SingleZipFileName", txtZipFileName.Text)
+            xw.WriteAttributeString("ZipEncrypt", chkZipPassword.Checked.ToString)
             If Not String.IsNullOrEmpty(txtZipPassword.Text) Then
                 xw.WriteAttributeString("EncryptedPassword", True.ToString)
                 xw.WriteAttributeString("ZipPassword", m_TripleDES.Encrypt(EightBytes(txtZipPassword.Text.Trim, True), "KEYPART1", "KEYPART2", "KEYPART3"))
             End If
             xw.WriteAttributeString("DeleteLocalFiles", chkDeleteLocalFiles.Checked.ToString)
             Dim lvwItem As ListViewItem
-            For Each lvwItem In lstFiles.Items
+            For Each lvwItem In lvFiles.Items
                 xw.WriteStartElement("SendFile")
                 xw.WriteValue(lvwItem.Text)
                 xw.WriteFullEndElement()
@@ -332,7 +332,7 @@ Partial Friend NotInheritable Class frmSendWizard
             xw.WriteAttributeString("Active", chkUseEmailNotification.Checked.ToString)
             If chkUseEmailNotification.Checked Then
                 xw.WriteStartElement("EmailToList")
-                xw.WriteValue(txtEmailToList.Text)
+                xw.WriteValue(txtTo.Text)
                 xw.WriteFullEndElement()
                 xw.WriteStartElement("EmailFrom")
                 xw.WriteValue(txtFrom.Text)
@@ -341,19 +341,19 @@ Partial Friend NotInheritable Class frmSendWizard
                 xw.WriteValue(txtSubject.Text)
                 xw.WriteFullEndElement()
                 xw.WriteStartElement("EmailBody")
-                xw.WriteValue(Me.ctlDefaultBody.RichTextBox.Rtf)
+                xw.WriteValue(Me.RichTextEditor1.RichTextBox.Rtf)
                 xw.WriteFullEndElement()
                 xw.WriteStartElement("SMTPSettings")
                 xw.WriteAttributeString("Server", txtSMTPServer.Text)
-                xw.WriteAttributeString("Port", nudPort.Value.ToString)
-                xw.WriteAttributeString("SSL", chkUseSSL.Checked.ToString)
-                xw.WriteAttributeString("UseDefaultCredentials", chkUseDefaultCreds.Checked.ToString)
-                xw.WriteAttributeString("Username", txtSMTPUser.Text)
-                If Not String.IsNullOrEmpty(txtSMTPPassword.Text) Then
+                xw.WriteAttributeString("Port", IntegerInputPort.Value.ToString)
+                xw.WriteAttributeString("SSL", chkEnableSSL.Checked.ToString)
+                xw.WriteAttributeString("UseDefaultCredentials", chkUseDefaultCredentials.Checked.ToString)
+                xw.WriteAttributeString("Username", txtUserName.Text)
+                If Not String.IsNullOrEmpty(txtPassword.Text) Then
                     xw.WriteAttributeString("EncryptedPassword", True.ToString)
-                    xw.WriteAttributeString("Password", m_TripleDES.Encrypt(EightBytes(txtSMTPPassword.Text.Trim, True), "KEYPART1", "KEYPART2", "KEYPART3"))
+                    xw.WriteAttributeString("Password", m_TripleDES.Encrypt(EightBytes(txtPassword.Text.Trim, True), "KEYPART1", "KEYPART2", "KEYPART3"))
                 End If
-                xw.WriteAttributeString("ThrottleRate", nudThrottle.Value.ToString)
+                xw.WriteAttributeString("ThrottleRate", IntegerInputThrottleRate.Value.ToString)
                 xw.WriteFullEndElement()
             End If 'email settings
             xw.WriteFullEndElement()
@@ -361,19 +361,19 @@ Partial Friend NotInheritable Class frmSendWizard
             xw.WriteStartElement("FTPSettings")
             xw.WriteAttributeString("Active", chkUseFTP.Checked.ToString)
             If chkUseFTP.Checked Then
-                xw.WriteAttributeString("ServerAddress", txtFtpServerAddress.Text.ToLower.Replace("ftp://", String.Empty))
-                xw.WriteAttributeString("TargetDirectory", txtFtpTargetDir.Text)
+                xw.WriteAttributeString("ServerAddress", txtServerAddress.Text.ToLower.Replace("ftp://", String.Empty))
+                xw.WriteAttributeString("TargetDirectory", txtTargetDirectory.Text)
                 xw.WriteAttributeString("UserName", txtFtpUsername.Text)
                 If Not String.IsNullOrEmpty(txtFtpPassword.Text) Then
                     xw.WriteAttributeString("EncryptedPassword", True.ToString)
                     xw.WriteAttributeString("Password", m_TripleDES.Encrypt(EightBytes(txtFtpPassword.Text.Trim, True), "KEYPART1", "KEYPART2", "KEYPART3"))
                 End If
 
-                xw.WriteAttributeString("TransferType", cmbFTPTransferType.SelectedIndex.ToString)
-                xw.WriteAttributeString("FileExists", cmbFTPFileExists.SelectedIndex.ToString)
-                xw.WriteAttributeString("UseMaxFileSize", chkFtpUseMaxFileSize.Checked.ToString)
-                xw.WriteAttributeString("MaxFileSize", nudFtpMaxFileSize.Value.ToString)
-                xw.WriteAttributeString("FileLockTimeout", nudFtpFileLockTimeout.Value.ToString)
+                xw.WriteAttributeString("TransferType", cbTransferType.SelectedIndex.ToString)
+                xw.WriteAttributeString("FileExists", cbFileExistsAction.SelectedIndex.ToString)
+                xw.WriteAttributeString("UseMaxFileSize", chkMaxFileSize.Checked.ToString)
+                xw.WriteAttributeString("MaxFileSize", DoubleInputMaxFileSize.Value.ToString)
+                xw.WriteAttributeString("FileLockTimeout", DoubleInputFileLockTimeOut.Value.ToString)
             End If 'FTP settings
             xw.WriteFullEndElement()
 
@@ -398,7 +398,7 @@ Partial Friend NotInheritable Class frmSendWizard
         Catch ex As Exception
             Dim ex1 As New MELTEDORException.clsException
             If Not (String.IsNullOrEmpty(My.Settings.ApplicationName)) Then ex1.ApplicationName = My.Settings.ApplicationName
-            If (ENABLE_UI_EX_LVL = True) Then
+            If (UseExceptionDialogs = True) Then
                 ex1.DisplayException(ex, True, MELTEDORException.ExceptionTypes.General, False, Nothing, False, Nothing)
             Else
                 ex1.WriteToEventLog(ex, EventLogEntryType.Error)

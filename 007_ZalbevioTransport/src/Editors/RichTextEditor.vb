@@ -1,0 +1,23 @@
+' Stands in for the maker's rich text editor control (Zalbevio.Remark.Editors), which cannot be
+' had here: a user control around one RichTextBox that it exposes.
+Namespace Global.Zalbevio.Remark.Editors.RichText
+
+    Public Class RichTextEditor
+        Inherits UserControl
+
+        Private ReadOnly oRichTextBox As New RichTextBox
+
+        Public Sub New()
+            oRichTextBox.Dock = DockStyle.Fill
+            Controls.Add(oRichTextBox)
+        End Sub
+
+        Public ReadOnly Property RichTextBox() As RichTextBox
+            Get
+                Return oRichTextBox
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
