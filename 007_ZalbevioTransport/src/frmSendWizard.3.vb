@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class frmSendWizard
     ''' spaces, as Triple DES takes whole 8-byte blocks.
     ''' </summary>
     Friend Function EightBytes(ByVal sText As String, ByVal bNullPad As Boolean) As String
-        Return sText.PadRight((sText.Length + 7) \ 8 * 8, If(bNullPad, ControlChars.NullChar, " "c))
+        Return sText.PadRight(((sText.Length + 7) \ 8) * 8, If(bNullPad, ControlChars.NullChar, " "c))
     End Function
 
     ''' <summary>

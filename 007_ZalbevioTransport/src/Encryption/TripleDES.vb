@@ -18,28 +18,36 @@ Namespace Global.Zalbevio.Encryption
         ''' Encrypts text whose length is a multiple of 8 and returns the cipher bytes as hex.
         ''' </summary>
         Public Function Encrypt(ByVal sText As String, ByVal sKey1 As String, ByVal sKey2 As String, ByVal sKey3 As String) As String
-            Return Transform(Encoding.ASCII.GetBytes(sText), True, sKey1 & sKey2 & sKey3)
+            Return Transform(Encoding.ASCII.GetBytes(sText), True, sKey1, sKey2, sKey3)
         End Function
 
         ''' <summary>
         ''' Decrypts hex cipher text and returns the plain bytes as hex.
         ''' </summary>
         Public Function Decrypt(ByVal sHex As String, ByVal sKey1 As String, ByVal sKey2 As String, ByVal sKey3 As String) As String
-            Return Transform(HexToBytes(sHex), False, sKey1 & sKey2 & sKey3)
+            Return Transform(HexToBytes(sHex), False, sKey1, sKey2, sKey3)
         End Function
 
         Public Function HexToAscii(ByVal sHex As String) As String
             Return Encoding.ASCII.GetString(HexToBytes(sHex))
         End Function
 
-        Private Shared Function Transform(ByVal aData As Byte(), ByVal bEncrypt As Boolean, ByVal sKey As String) As String
-            Using o3DES As New TripleDESCryptoServiceProvider
-                o3DES.Key = Encoding.ASCII.GetBytes(sKey)
-                o3DES.Mode = CipherMode.ECB
-                o3DES.Padding = PaddingMode.None
-                Dim oTransform As ICryptoTransform = If(bEncrypt, o3DES.CreateEncryptor(), o3DES.CreateDecryptor())
-                Return BitConverter.ToString(oTransform.TransformFinalBlock(aData, 0, aData.Length)).Replace("-", String.Empty)
-            End Using
+        ''' <summary>
+        ''' Triple DES in encrypt-decrypt-encrypt order, one single DES step per key part, so that key
+        ''' parts which match after DES parity (refused by the framework's TripleDES) still serve.
+        ''' </summary>
+        Private Shared Function Transform(ByVal aData As Byte(), ByVal bEncrypt As Boolean, ByVal ParamArray aKeys As String()) As String
+            If Not bEncrypt Then Array.Reverse(aKeys)
+            For i As Integer = 0 To 2
+                Using oDES As New DESCryptoServiceProvider
+                    oDES.Mode = CipherMode.ECB
+                    oDES.Padding = PaddingMode.None
+                    Dim aKey As Byte() = Encoding.ASCII.GetBytes(aKeys(i))
+                    Dim oTransform As ICryptoTransform = If((i = 1) = bEncrypt, oDES.CreateDecryptor(aKey, New Byte(7) {}), oDES.CreateEncryptor(aKey, New Byte(7) {}))
+                    aData = oTransform.TransformFinalBlock(aData, 0, aData.Length)
+                End Using
+            Next
+            Return BitConverter.ToString(aData).Replace("-", String.Empty)
         End Function
 
         Private Shared Function HexToBytes(ByVal sHex As String) As Byte()

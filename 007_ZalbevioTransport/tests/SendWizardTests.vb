@@ -1,0 +1,103 @@
+Imports Zalbevio.Transport
+
+Public Class SendWizardTests
+
+    Private ReadOnly sFolder As String = Path.Combine(Path.GetTempPath, "h8t" & Guid.NewGuid.ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(sFolder)
+        File.WriteAllText(F("report.txt"), "report")
+        File.WriteAllText(F("a.csv"), "a")
+        File.WriteAllText(F("b.csv"), "b")
+    End Sub
+
+    Private Function F(ByVal sName As String) As String
+        Return Path.Combine(sFolder, sName)
+    End Function
+
+    ' Runs once on the UI thread while a modal loop is up, and hands it the last opened form.
+    Private Shared Sub Answer(ByVal oAction As Action(Of Form))
+        Dim oTimer As New Timer With {.Interval = 300}
+        AddHandler oTimer.Tick, Sub()
+                                    oTimer.Stop()
+                                    oAction(Application.OpenForms(Application.OpenForms.Count - 1))
+                                End Sub
+        oTimer.Start()
+    End Sub
+
+    Private Function Wizard(ByVal sConfig As String) As frmSendWizard
+        File.WriteAllText(F("send.xml"), "<SendConfig><SendFiles>" & _
+            "<SendFile>" & F("report.txt") & "</SendFile><SendFile>" & F("*.csv") & "</SendFile></SendFiles>" & _
+            "<EmailSettings Active=""True""><EmailToList>ann@x.org, bob@x.org;carl@x.org;</EmailToList>" & _
+            "<EmailFrom>me@x.org</EmailFrom><EmailSubject>Files</EmailSubject>" & _
+            "<EmailBody>{\rtf1\ansi Hello \b team\b0\par}</EmailBody><SMTPSettings Port=""25"" ThrottleRate=""500"" /></EmailSettings>" & _
+            "<FTPSettings Active=""True"" ServerAddress=""host.local"" TargetDirectory=""/in"" TransferType=""1"" FileExists=""1"" MaxFileSize=""9"" FileLockTimeout=""7"" />" & _
+            sConfig & "</SendConfig>")
+        Dim oWizard As New frmSendWizard
+        Assert.True(oWizard.LoadConfig(F("send.xml")))
+        Return oWizard
+    End Function
+
+    <Fact>
+    Public Sub Entry_ShowsWizardOnConfigAndHandsBackMessageAndSession()
+        Wizard("")
+        Dim oSender As New Sender
+        Answer(Sub(oForm) oForm.DialogResult = DialogResult.OK)
+        Assert.True(oSender.ShowWizard(F("send.xml")))
+        With oSender.EmailMessage
+            Assert.Equal({"ann@x.org", "bob@x.org", "carl@x.org"}, .ToList.Cast(Of String))
+            Assert.Equal("Files", .Message.Subject)
+            Assert.Contains("Hello <b>team</b>", .Message.Body)
+            Assert.Equal({"a.csv", "b.csv", "report.txt"}, .Message.Attachments.Select(Function(a) a.Name).OrderBy(Function(s) s))
+        End With
+        With oSender.FTPSession
+            Assert.Equal("host.local", .ServerAddress)
+            Assert.Equal("/in", .TargetDirectory)
+            Assert.Equal(FTPSession.TransType.ASCII, .TransferType)
+            Assert.Equal(FTPSession.FileExistsAct.DoNotUpload, .FileExistsAction)
+            Assert.Equal(0.0, .MaxFileSize)
+            Assert.Equal(7S, .FileLockTimeOut)
+            Assert.Equal(3, .SendFiles.Count)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub Cancel_HandsBackNothing()
+        Dim oSender As New Sender
+        Answer(Sub(oForm) oForm.DialogResult = DialogResult.Cancel)
+        Assert.False(oSender.ShowWizard())
+        Assert.Null(oSender.EmailMessage)
+    End Sub
+
+    Private Shared Function Values(ByVal w As frmSendWizard) As Object()
+        Return {w.txtZipPassword.Text, w.txtPassword.Text, w.txtFTPPassword.Text, w.txtTo.Text, w.txtFrom.Text, w.txtSubject.Text, _
+                w.txtServerAddress.Text, w.txtTargetDirectory.Text, w.txtZipFileName.Text, w.chkZipAttachment.Checked, _
+                w.rdoSingleZipFile.Checked, w.chkMaxFileSize.Checked, w.IntegerInputPort.Value, w.IntegerInputThrottleRate.Value, _
+                w.DoubleInputMaxFileSize.Value, w.DoubleInputFileLockTimeOut.Value, w.cbTransferType.SelectedIndex, w.cbFileExistsAction.SelectedIndex}
+    End Function
+
+    <Fact>
+    Public Sub SaveConfig_StoresPasswordsEncrypted_AndLoadConfigReadsTheSameControls()
+        Dim oWizard As frmSendWizard = Wizard("")
+        oWizard.txtZipPassword.Text = "zip secret"
+        oWizard.txtPassword.Text = "smtp secret"
+        oWizard.txtFTPPassword.Text = "ftp"
+        oWizard.chkZipAttachment.Checked = True
+        oWizard.rdoSingleZipFile.Checked = True
+        oWizard.txtZipFileName.Text = "all.zip"
+        oWizard.chkMaxFileSize.Checked = True
+        Dim sSaved As String = F("saved.xml")
+        Answer(Sub(oForm) oForm.Controls.OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick())
+        Assert.True(oWizard.SaveConfig(sSaved))
+        Dim sXml As String = File.ReadAllText(sSaved)
+        Assert.DoesNotContain("secret", sXml)
+        Assert.Contains("EncryptedPassword=""True""", sXml)
+
+        Dim oLoaded As New frmSendWizard
+        Assert.True(oLoaded.LoadConfig(sSaved))
+        Assert.Equal(Values(oWizard), Values(oLoaded))
+        Assert.Equal("Hello team", oLoaded.RichTextEditor1.RichTextBox.Text.TrimEnd)
+        Assert.Equal(2, oLoaded.lvFiles.Items.Count)
+    End Sub
+
+End Class
