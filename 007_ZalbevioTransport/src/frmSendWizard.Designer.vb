@@ -63,6 +63,7 @@ Partial Friend NotInheritable Class frmSendWizard
         OpenFileDialogMain = New OpenFileDialog
         SaveFileDialogMain = New SaveFileDialog
 
+        pnlHeader.Name = "pnlHeader"
         pnlHeader.Dock = DockStyle.Top
         pnlHeader.Height = 40
         pnlHeader.BackColor = Color.SteelBlue

@@ -100,4 +100,61 @@ Public Class SendWizardTests
         Assert.Equal(2, oLoaded.lvFiles.Items.Count)
     End Sub
 
+    <Fact>
+    Public Sub Zip_OneArchivePerFileWithPassword_OrOneArchiveForAll()
+        Dim oWizard As frmSendWizard = Wizard("")
+        oWizard.chkZipAttachment.Checked = True
+        oWizard.chkZipPassword.Checked = True
+        oWizard.txtZipPassword.Text = "pw"
+        Dim oMessage As EmailMessage = oWizard.GetEmailMessage()
+        Assert.Equal({"a.csv.zip", "b.csv.zip", "report.txt.zip"}, oMessage.Message.Attachments.Select(Function(a) a.Name).OrderBy(Function(s) s))
+        oMessage.Message.Dispose()
+        Using oZip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(Path.Combine(oWizard.emailCacheFolder, "report.txt.zip"))
+            Assert.True(oZip("report.txt").UsesEncryption)
+        End Using
+
+        oWizard.rdoSingleZipFile.Checked = True
+        oWizard.chkZipPassword.Checked = False
+        oWizard.txtZipFileName.Text = "all.zip"
+        Dim oSession As FTPSession = oWizard.GetFTPSession()
+        Assert.Equal({Path.Combine(oWizard.emailCacheFolder, "all.zip")}, oSession.SendFiles.Cast(Of String))
+        Using oZip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(oSession.SendFiles(0))
+            Assert.Equal({"a.csv", "b.csv", "report.txt"}, oZip.EntryFileNames.OrderBy(Function(s) s))
+            Assert.False(oZip("a.csv").UsesEncryption)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ErrorPaths_BadSender_NoFTPServer_AndNonXMLConfig()
+        Dim oWizard As frmSendWizard = Wizard("")
+        oWizard.txtFrom.Text = "not an address"
+        Assert.Null(oWizard.GetEmailMessage())
+        oWizard.txtServerAddress.Text = "ftp://"
+        Assert.Null(oWizard.GetFTPSession())
+
+        Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", "local:" & F("log"))
+        File.WriteAllText(F("bad.xml"), "not xml")
+        Assert.False(oWizard.LoadConfig(F("bad.xml")))
+        Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", Nothing)
+        Assert.Contains(Directory.GetFiles(F("log"), "*", SearchOption.AllDirectories), Function(s) File.ReadAllText(s).Contains("XmlException"))
+    End Sub
+
+    <Theory>
+    <InlineData(Sender.ButtonTheme.Blue, DevComponents.DotNetBar.eButtonColor.BlueWithBackground)>
+    <InlineData(Sender.ButtonTheme.Orange, DevComponents.DotNetBar.eButtonColor.OrangeWithBackground)>
+    Public Sub InheritTheme_RecoloursFormHeaderAndButtons(ByVal eTheme As Sender.ButtonTheme, ByVal eColor As DevComponents.DotNetBar.eButtonColor)
+        Using oWizard As New frmSendWizard
+            InheritTheme(oWizard, Color.Beige, Color.Navy, eTheme)
+            Assert.Equal(Color.Beige, oWizard.BackColor)
+            Assert.Equal(Color.Navy, oWizard.pnlHeader.BackColor)
+            Assert.Equal(Color.Navy, oWizard.pnlHeader.Controls(0).BackColor)
+            Assert.Equal(eColor, oWizard.btnOK.ColorTable)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FilesWithExtension_ListsTheFolderFilesOfThatExtension()
+        Assert.Equal({"a.csv", "b.csv"}, Utilities.FilesWithExtension(sFolder & Path.DirectorySeparatorChar, "csv").Split(","c).OrderBy(Function(s) s))
+    End Sub
+
 End Class
