@@ -532,21 +532,21 @@ Public Class Form1
     End Sub 'bulletsToolStripButton_Click
 
     Private Sub cutToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cutToolStripButton.Click
-        ' Shift+Del cuts, Ctrl+Insert copies and Shift+Insert pastes in the control that has
+        ' Ctrl+X cuts, Ctrl+C copies and Ctrl+V pastes in the control that has
         ' focus.
-        SendKeys.Send("+{DEL}")
+        SendKeys.Send("^x")
         ' SendKeys.Send does not wait for the keys to be processed, so this may read the state
         ' from before the edit.
         UpdateTextInfo()
     End Sub 'cutToolStripButton_Click
 
     Private Sub copyToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles copyToolStripButton.Click
-        SendKeys.Send("^{INSERT}")
+        SendKeys.Send("^c")
         UpdateTextInfo()
     End Sub 'copyToolStripButton_Click
 
     Private Sub pasteToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pasteToolStripButton.Click
-        SendKeys.Send("+{INSERT}")
+        SendKeys.Send("^v")
         UpdateTextInfo()
     End Sub 'pasteToolStripButton_Click
 End Class
