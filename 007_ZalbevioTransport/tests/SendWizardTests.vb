@@ -25,25 +25,28 @@ Public Class SendWizardTests
         oTimer.Start()
     End Sub
 
-    Private Function Wizard(ByVal sConfig As String) As frmSendWizard
+    Private Function Config() As String
         File.WriteAllText(F("send.xml"), "<SendConfig><SendFiles>" & _
             "<SendFile>" & F("report.txt") & "</SendFile><SendFile>" & F("*.csv") & "</SendFile></SendFiles>" & _
             "<EmailSettings Active=""True""><EmailToList>ann@x.org, bob@x.org;carl@x.org;</EmailToList>" & _
             "<EmailFrom>me@x.org</EmailFrom><EmailSubject>Files</EmailSubject>" & _
             "<EmailBody>{\rtf1\ansi Hello \b team\b0\par}</EmailBody><SMTPSettings Port=""25"" ThrottleRate=""500"" /></EmailSettings>" & _
             "<FTPSettings Active=""True"" ServerAddress=""host.local"" TargetDirectory=""/in"" TransferType=""1"" FileExists=""1"" MaxFileSize=""9"" FileLockTimeout=""7"" />" & _
-            sConfig & "</SendConfig>")
+            "</SendConfig>")
+        Return F("send.xml")
+    End Function
+
+    Private Function Wizard() As frmSendWizard
         Dim oWizard As New frmSendWizard
-        Assert.True(oWizard.LoadConfig(F("send.xml")))
+        Assert.True(oWizard.LoadConfig(Config()))
         Return oWizard
     End Function
 
     <Fact>
     Public Sub Entry_ShowsWizardOnConfigAndHandsBackMessageAndSession()
-        Wizard("")
         Dim oSender As New Sender
         Answer(Sub(oForm) oForm.DialogResult = DialogResult.OK)
-        Assert.True(oSender.ShowWizard(F("send.xml")))
+        Assert.True(oSender.ShowWizard(Config()))
         With oSender.EmailMessage
             Assert.Equal({"ann@x.org", "bob@x.org", "carl@x.org"}, .ToList.Cast(Of String))
             Assert.Equal("Files", .Message.Subject)
@@ -78,7 +81,7 @@ Public Class SendWizardTests
 
     <Fact>
     Public Sub SaveConfig_StoresPasswordsEncrypted_AndLoadConfigReadsTheSameControls()
-        Dim oWizard As frmSendWizard = Wizard("")
+        Dim oWizard As frmSendWizard = Wizard()
         oWizard.txtZipPassword.Text = "zip secret"
         oWizard.txtPassword.Text = "smtp secret"
         oWizard.txtFTPPassword.Text = "ftp"
@@ -102,7 +105,7 @@ Public Class SendWizardTests
 
     <Fact>
     Public Sub Zip_OneArchivePerFileWithPassword_OrOneArchiveForAll()
-        Dim oWizard As frmSendWizard = Wizard("")
+        Dim oWizard As frmSendWizard = Wizard()
         oWizard.chkZipAttachment.Checked = True
         oWizard.chkZipPassword.Checked = True
         oWizard.txtZipPassword.Text = "pw"
@@ -126,7 +129,7 @@ Public Class SendWizardTests
 
     <Fact>
     Public Sub ErrorPaths_BadSender_NoFTPServer_AndNonXMLConfig()
-        Dim oWizard As frmSendWizard = Wizard("")
+        Dim oWizard As frmSendWizard = Wizard()
         oWizard.txtFrom.Text = "not an address"
         Assert.Null(oWizard.GetEmailMessage())
         oWizard.txtServerAddress.Text = "ftp://"
