@@ -100,7 +100,8 @@ Public Class Form1Tests
         Assert.StartsWith("twoone two", f.rtf1.Text)
     End Sub
 
-    ' The toolbar buttons send keys, which arrive through the message loop.
+    ' The toolbar buttons send keys, which arrive through the message loop (Mono's paste adds a
+    ' line end, hence StartsWith).
     Private Sub Press(name As String)
         Tool(name).PerformClick()
         Application.DoEvents()
