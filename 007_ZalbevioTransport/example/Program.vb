@@ -1,8 +1,8 @@
-' Plays the COM host: writes a configuration and two files, opens the send wizard on them through
-' Sender, confirms it from a timer and prints the e-mail message and FTP session it handed back.
+' Plays the COM host: opens the send wizard through Sender on the configuration file given (or on
+' one it writes with two files), confirms it from a timer and prints the e-mail message and FTP session it handed back.
 Module Program
 
-    Sub Main()
+    Sub Main(ByVal args() As String)
         Dim sFolder As String = Path.Combine(Path.GetTempPath, "ZalbevioTransportExample")
         Directory.CreateDirectory(sFolder)
         File.WriteAllText(Path.Combine(sFolder, "report.txt"), "Monthly report")
@@ -17,6 +17,7 @@ Module Program
             "<SMTPSettings Server=""127.0.0.1"" Port=""25"" /></EmailSettings>" & _
             "<FTPSettings Active=""True"" ServerAddress=""127.0.0.1"" TargetDirectory=""/incoming"" UserName=""ftpuser"" TransferType=""0"" FileExists=""0"" />" & _
             "</SendConfig>")
+        If args.Length > 0 Then sConfig = args(0)
 
         Dim oTimer As New Timer With {.Interval = 1000}
         AddHandler oTimer.Tick, Sub()
@@ -27,20 +28,24 @@ Module Program
 
         Dim oSender As New Zalbevio.Transport.Sender
         Console.WriteLine("Confirmed: " & oSender.ShowWizard(sConfig))
-        With oSender.EmailMessage
-            Console.WriteLine("To: " & String.Join(", ", .ToList.ToArray))
-            Console.WriteLine("Subject: " & .Message.Subject)
-            For Each oAttachment As System.Net.Mail.Attachment In .Message.Attachments
-                Console.WriteLine("Attachment: " & oAttachment.Name)
-            Next
-            Console.WriteLine(.Message.Body)
-        End With
-        With oSender.FTPSession
-            Console.WriteLine("FTP server: " & .ServerAddress & ", folder: " & .TargetDirectory)
-            For Each sFile As String In .SendFiles
-                Console.WriteLine("FTP file: " & sFile)
-            Next
-        End With
+        If oSender.EmailMessage IsNot Nothing Then
+            With oSender.EmailMessage
+                Console.WriteLine("To: " & String.Join(", ", .ToList.ToArray))
+                Console.WriteLine("Subject: " & .Message.Subject)
+                For Each oAttachment As System.Net.Mail.Attachment In .Message.Attachments
+                    Console.WriteLine("Attachment: " & oAttachment.Name)
+                Next
+                Console.WriteLine(.Message.Body)
+            End With
+        End If
+        If oSender.FTPSession IsNot Nothing Then
+            With oSender.FTPSession
+                Console.WriteLine("FTP server: " & .ServerAddress & ", folder: " & .TargetDirectory)
+                For Each sFile As String In .SendFiles
+                    Console.WriteLine("FTP file: " & sFile)
+                Next
+            End With
+        End If
     End Sub
 
 End Module
