@@ -6,10 +6,12 @@ cd "$(dirname "$0")"
 root=$(pwd)
 shopt -s nullglob
 projects=(stubs/*/*.??proj */src/*.??proj */tests/*.??proj */example/*.??proj)
-rm -rf .build && mkdir .build
-dotnet new sln -n All -o .build --format sln >/dev/null
-dotnet sln .build/All.sln add "${projects[@]}" >/dev/null
-dotnet build .build/All.sln -nologo -v q -clp:ErrorsOnly
+sln=.build/$$
+rm -rf "$sln" && mkdir -p "$sln"
+dotnet new sln -n All -o "$sln" --format sln >/dev/null
+dotnet sln "$sln/All.sln" add "${projects[@]}" >/dev/null
+dotnet build "$sln/All.sln" -nologo -v q -clp:ErrorsOnly
+rm -rf "$sln"
 export PATH="$root/stubs/bin:$PATH"
 if [ -z "${DISPLAY:-}" ]; then
   n=97; while [ -e /tmp/.X$n-lock ]; do n=$((n + 1)); done
