@@ -46,6 +46,7 @@ Module Program
             Threading.Thread.Sleep(100)
         Next
         Console.WriteLine("Mail client was handed: " & File.ReadAllText(sLog).Trim())
+        File.Delete(sLog)
 
         Dim sBody As String = Nothing, sAddress As String = Nothing
         Dim bCopied = CopyActivationRequestToClipboard(oSSCP, sRequest, sKey, oInit, sBody, sAddress)

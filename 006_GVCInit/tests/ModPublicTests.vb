@@ -39,12 +39,16 @@ Public Class ModPublicTests
     Private Shared Function Mailed(act As Func(Of Boolean)) As String
         Dim log = Path.GetTempFileName()
         Environment.SetEnvironmentVariable("XDG_OPEN_LOG", log)
-        Assert.True(act())
-        For i = 1 To 100
-            If File.ReadAllText(log) <> "" Then Return File.ReadAllText(log).Trim()
-            Threading.Thread.Sleep(50)
-        Next
-        Return ""
+        Try
+            Assert.True(act())
+            For i = 1 To 100
+                If File.ReadAllText(log) <> "" Then Return File.ReadAllText(log).Trim()
+                Threading.Thread.Sleep(50)
+            Next
+            Return ""
+        Finally
+            File.Delete(log)
+        End Try
     End Function
 
     <Theory>
