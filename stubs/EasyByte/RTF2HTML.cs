@@ -59,9 +59,9 @@ namespace EasyByte
             string blip = null;
             Action<string> text = s =>
             {
+                if (skipChars > 0) { skipChars--; return; }
                 if (st.Skip) return;
                 if (st.Pict) { hex.Append(s); return; }
-                if (skipChars > 0) { skipChars--; return; }
                 var last = runs.Count > 0 ? runs[runs.Count - 1] : null;
                 if (last != null && last.Text != null && last.Text != "\n" && last.Text != "\v" && s != "\n" && s != "\v"
                     && last.B == st.B && last.I == st.I && last.U == st.U)
