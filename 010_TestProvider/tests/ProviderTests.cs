@@ -10,14 +10,13 @@ using Xunit;
 
 using Provider = TestProvider.TestProvider;
 
-public class ProviderTests
+public class ProviderTests : IDisposable
 {
-    static string TempDir()
-    {
-        string dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N")) + Path.DirectorySeparatorChar;
-        Directory.CreateDirectory(dir);
-        return dir;
-    }
+    readonly string dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N")) + Path.DirectorySeparatorChar;
+
+    public ProviderTests() => Directory.CreateDirectory(dir);
+
+    public void Dispose() => Directory.Delete(dir, true);
 
     static void AddQuestion(Variant variant, string text)
     {
@@ -69,7 +68,7 @@ public class ProviderTests
         AddQuestion(test.LastVariant, "two plus two");
         test.LastVariant.LastQuestion.Ball = 1.5f;
         test.LastVariant.LastQuestion.Countdown = 30;
-        string file = TempDir() + "t.test";
+        string file = dir + "t.test";
         test.SaveToFile(file);
 
         Provider loaded = Provider.LoadFromFile(file);
@@ -94,7 +93,7 @@ public class ProviderTests
     [MemberData(nameof(Graphs))]
     public void BinderAdmitsOnlyListedTypes(object graph, bool allowed)
     {
-        string file = TempDir() + "g.test";
+        string file = dir + "g.test";
         using (var output = File.Create(file))
         using (var gzip = new GZipStream(output, CompressionMode.Compress))
             new BinaryFormatter().Serialize(gzip, graph);
@@ -113,7 +112,6 @@ public class ProviderTests
         AddQuestion(test.LastVariant, "first question");
         test.AppendVariant();
         AddQuestion(test.LastVariant, "second <b> & more");
-        string dir = TempDir();
         test.Extract(dir);
 
         Assert.Equal(2, Directory.GetFiles(dir, "*.html").Length);
