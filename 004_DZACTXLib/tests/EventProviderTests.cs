@@ -18,7 +18,7 @@ public class EventProviderTests
         return args;
     }
 
-    void Status(ref string item, ref int percent, ref int cancel) => calls.Add(item + percent);
+    void Status(ref string item, ref int percent, ref int cancel) => calls.Add(item + percent + cancel);
     void Cancel(ref string item, ref int percent, ref int cancel) => cancel = 1;
 
     [Fact]
@@ -34,7 +34,7 @@ public class EventProviderTests
         Assert.Equal(new object[] { "a.txt", 50, 1 }, Raise("ZipMajorStatus", "a.txt", 50, 0));
         Assert.Equal(new object[] { "new_b.txt", 1, 2, 3, "b.txt", 1 }, Raise("ZipRenameCallback", "b.txt", 1, 2, 3, "b.txt", 0));
         Raise("ZipMinorStatus", "c.txt", 10, 0);
-        Assert.Equal(new[] { "a.txt50" }, calls);
+        Assert.Equal(new[] { "a.txt500" }, calls);
     }
 
     [Fact]
@@ -47,7 +47,7 @@ public class EventProviderTests
         Assert.Equal(1, Raise("ZipMajorStatus", "a", 5, 0)[2]);
         events.ZipMajorStatus -= Cancel;
         Assert.Equal(0, Raise("ZipMajorStatus", "b", 6, 0)[2]);
-        Assert.Equal(new[] { "a5", "b6" }, calls);
+        Assert.Equal(new[] { "a50", "b60" }, calls);
     }
 
     [Fact]
@@ -57,7 +57,7 @@ public class EventProviderTests
         events.ZipMajorStatus += Status;
         events.ZipMajorStatus -= Cancel;
         Raise("ZipMajorStatus", "a", 7, 0);
-        Assert.Equal(new[] { "a7" }, calls);
+        Assert.Equal(new[] { "a70" }, calls);
     }
 
     [Fact]
