@@ -58,4 +58,15 @@ public class EventProviderTests
         Raise("Click");
         Assert.Empty(calls);
     }
+
+    [Fact]
+    public void RemovingTheLastHandlerUnadvisesItBeforeTheRelease()
+    {
+        events.add_PageChange(PageA);
+        // The release of the connection point that follows is Marshal.ReleaseComObject, which Mono
+        // refuses for the managed stand-in (ArgumentException): only what comes before it is checked.
+        try { events.remove_PageChange(PageA); } catch (System.ArgumentException) { }
+        Raise("PageChange", 7);
+        Assert.Empty(calls);
+    }
 }

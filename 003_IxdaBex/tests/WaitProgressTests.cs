@@ -62,4 +62,15 @@ public class WaitProgressTests
         Raise();
         Assert.Empty(calls);
     }
+
+    [Fact]
+    public void RemovingTheLastHandlerUnadvisesItBeforeTheRelease()
+    {
+        events.ButtonClick += First;
+        // The release of the connection point that follows is Marshal.ReleaseComObject, which Mono
+        // refuses for the managed stand-in (ArgumentException): only what comes before it is checked.
+        try { events.ButtonClick -= First; } catch (ArgumentException) { }
+        Raise();
+        Assert.Empty(calls);
+    }
 }

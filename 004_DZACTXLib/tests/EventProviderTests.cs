@@ -70,4 +70,15 @@ public class EventProviderTests
         Raise("ZipMinorStatus", "b", 2, 0);
         Assert.Empty(calls);
     }
+
+    [Fact]
+    public void RemovingTheLastHandlerUnadvisesItBeforeTheRelease()
+    {
+        events.ZipMajorStatus += Status;
+        // The release of the connection point that follows is Marshal.ReleaseComObject, which Mono
+        // refuses for the managed stand-in (ArgumentException): only what comes before it is checked.
+        try { events.ZipMajorStatus -= Status; } catch (System.ArgumentException) { }
+        Raise("ZipMajorStatus", "a.txt", 1, 0);
+        Assert.Empty(calls);
+    }
 }
