@@ -1,6 +1,7 @@
 Imports Zalbevio.Transport
 
 Public Class SendWizardTests
+    Implements IDisposable
 
     Private ReadOnly sFolder As String = Path.Combine(Path.GetTempPath, "h8t" & Guid.NewGuid.ToString("N"))
 
@@ -9,6 +10,10 @@ Public Class SendWizardTests
         File.WriteAllText(F("report.txt"), "report")
         File.WriteAllText(F("a.csv"), "a")
         File.WriteAllText(F("b.csv"), "b")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(sFolder, True)
     End Sub
 
     Private Function F(ByVal sName As String) As String
@@ -125,6 +130,7 @@ Public Class SendWizardTests
             Assert.Equal({"a.csv", "b.csv", "report.txt"}, oZip.EntryFileNames.OrderBy(Function(s) s))
             Assert.False(oZip("a.csv").UsesEncryption)
         End Using
+        Directory.Delete(oWizard.emailCacheFolder, True)
     End Sub
 
     <Fact>
