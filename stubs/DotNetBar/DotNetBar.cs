@@ -72,7 +72,7 @@ namespace DevComponents.DotNetBar
     /// <summary>Shows each control's SuperTooltipInfo (header, body, footer) as a tooltip.</summary>
     public class SuperTooltip : System.ComponentModel.Component
     {
-        private readonly ToolTip tip = new ToolTip();
+        private readonly ToolTip tip = new ToolTip { ShowAlways = true };
         private readonly System.Collections.Generic.Dictionary<Control, SuperTooltipInfo> infos = new System.Collections.Generic.Dictionary<Control, SuperTooltipInfo>();
 
         public string LicenseKey { get; set; }
