@@ -14,6 +14,9 @@ Public Class Form1Tests
         f.Show()
         RemoveHandler Application.ThreadException, AddressOf Ignore
         f.rtf1.Text = "one two"
+        ' The pages of an earlier run must not stand in for the ones a test expects.
+        File.Delete(temp & "HTMLDemo.html")
+        File.Delete(temp & "HTMLDemo.txt")
     End Sub
 
     Private Sub Ignore(sender As Object, e As Threading.ThreadExceptionEventArgs)
