@@ -115,12 +115,13 @@ namespace TestEditor
 
 		/// <summary>
 		/// The question in each editor is stored in its variant only when the number changes, so
-		/// it is stored here before the test is written out.
+		/// it is stored here before the test is written out, at the number last acted on (the box
+		/// may hold text that is not a question's number).
 		/// </summary>
 		void storeShownQuestions()
 		{
 			foreach (VariantTabPage page in variantTabControl.TabPages)
-				page.QuestionManagerUserControl.Variant.QuestionList[page.QuestionManagerUserControl.QuestionPresent] = page.QuestionEditUserControl.Question;
+				page.QuestionManagerUserControl.Variant.QuestionList[page.QuestionManagerUserControl.QuestionBefore] = page.QuestionEditUserControl.Question;
 		}
 
 		void openTestFile()
