@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports RTF2HTMLVB
 
 Public Class Form1Tests
