@@ -10,7 +10,7 @@ namespace ComHost
     public class WaitDialog : ConnectionPointContainer, _clsMELTEDORWaitProgress
     {
         public readonly Form Form = new Form { Text = "Please wait", Size = new Size(260, 110), StartPosition = FormStartPosition.CenterParent };
-        public readonly Button Button = new Button { Text = "Cancel", Location = new Point(85, 30) };
+        public readonly Button Button = new Button { Text = "Cancel", Location = new Point(85, 30), AutoSize = true };
 
         public WaitDialog() : base(typeof(__clsMELTEDORWaitProgress))
         {
