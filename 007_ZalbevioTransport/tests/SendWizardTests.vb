@@ -70,6 +70,23 @@ Public Class SendWizardTests
     End Sub
 
     <Fact>
+    Public Sub Entry_EmailPageShownBeforeOK_KeepsTheBodyFormatting()
+        File.WriteAllText(F("send.xml"), File.ReadAllText(Config).Replace("\b0", "\b0  \i now\i0"))
+        Dim oSender As New Sender
+        Answer(Sub(oForm)
+                   Dim oWizard As frmSendWizard = DirectCast(oForm, frmSendWizard)
+                   oWizard.tabWizard.SelectedIndex = 1
+                   Application.DoEvents()
+                   Answer(Sub(oDialog) oDialog.Controls.OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick())
+                   oWizard.SaveConfig(F("shown.xml"))
+                   oWizard.DialogResult = DialogResult.OK
+               End Sub)
+        Assert.True(oSender.ShowWizard(F("send.xml")))
+        Assert.Matches("<b>team ?</b> ?<i>now</i>", oSender.EmailMessage.Message.Body)
+        Assert.Matches("\\b team.*\\i now", File.ReadAllText(F("shown.xml")))
+    End Sub
+
+    <Fact>
     Public Sub Cancel_HandsBackNothing()
         Dim oSender As New Sender
         Answer(Sub(oForm) oForm.DialogResult = DialogResult.Cancel)

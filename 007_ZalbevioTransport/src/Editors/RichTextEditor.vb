@@ -10,6 +10,7 @@ Namespace Global.Zalbevio.Remark.Editors.RichText
         Public Sub New()
             oRichTextBox.Dock = DockStyle.Fill
             Controls.Add(oRichTextBox)
+            Dim hWnd As IntPtr = oRichTextBox.Handle 'Mono drops the formatting of RTF set into a box that has no handle yet, once it gets one
         End Sub
 
         Public ReadOnly Property RichTextBox() As RichTextBox
