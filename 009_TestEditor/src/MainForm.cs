@@ -70,7 +70,14 @@ namespace TestEditor
 
 		public void OpenTest(string fileName)
 		{
-			showTest(TestProvider.LoadFromFile(fileName));
+			try
+			{
+				showTest(TestProvider.LoadFromFile(fileName));
+			}
+			catch (Exception exception)
+			{
+				MessageBox.Show(exception.Message);
+			}
 		}
 
 		public void SaveTest(string fileName)
@@ -179,7 +186,7 @@ namespace TestEditor
 					// the number change stores that same question back.
 					if (variant.QuestionList.Count < 2)
 						return true;
-					int index = manager.QuestionPresent;
+					int index = manager.QuestionBefore;
 					variant.RemoveQuestion(index);
 					index = Math.Min(index, variant.QuestionList.Count - 1);
 					editor.Question = variant.QuestionList[index];

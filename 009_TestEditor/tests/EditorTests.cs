@@ -2,6 +2,7 @@ using System;
 using System.ComponentModel;
 using System.Drawing;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using TestEditor;
@@ -121,6 +122,17 @@ public class EditorTests : IDisposable
     }
 
     [Fact]
+    public void DeleteWithNoNumberInTheBoxRemovesTheShownQuestion()
+    {
+        Type("a", "1", "1", "1");
+        AddQuestion(); Type("b", "2", "2", "2");
+        Number("abc");
+        Call(Page.QuestionManagerUserControl, "deleteCurrentQuestionToolStripButton_Click");
+        Assert.Single(Page.QuestionManagerUserControl.Variant.QuestionList);
+        Assert.Equal("a|1|1|1", Shown());
+    }
+
+    [Fact]
     public void ToolbarFormatsTheSelection()
     {
         QuestionEditUserControl edit = Page.QuestionEditUserControl;
@@ -182,6 +194,30 @@ public class EditorTests : IDisposable
         Directory.Delete(dir, true);
     }
 
+    [Fact]
+    public void OpeningAFileThatIsNoTestShowsTheErrorAndKeepsTheTest()
+    {
+        string file = Path.GetTempFileName();
+        File.WriteAllText(file, "no test");
+        Type("kept", "1", "2", "3");
+        object test = form.TestProvider;
+        int boxes = 0;
+        // A timer answers the message box, which runs its own modal loop.
+        using (Timer timer = new Timer { Interval = 50 })
+        {
+            timer.Tick += delegate
+            {
+                foreach (Form box in Application.OpenForms.Cast<Form>().ToArray())
+                    if (box != form && box.DialogResult == DialogResult.None) { boxes++; box.DialogResult = DialogResult.OK; }
+            };
+            timer.Start();
+            form.OpenTest(file);
+        }
+        File.Delete(file);
+        Assert.Equal(1, boxes);
+        Assert.Same(test, form.TestProvider);
+        Assert.Equal("kept|1|2|3", Shown());
+    }
 }
 
 public class RuleTests

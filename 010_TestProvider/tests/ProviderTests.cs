@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.IO.Compression;
+using System.Net;
 using System.Runtime.Serialization;
 using System.Runtime.Serialization.Formatters.Binary;
 using System.Windows.Forms;
@@ -117,6 +118,16 @@ public class ProviderTests : IDisposable
         Assert.Equal(2, Directory.GetFiles(dir, "*.html").Length);
         Assert.Contains("first question", File.ReadAllText(dir + test.GetFileName(0, 0) + ".html"));
         Assert.Contains("second &lt;b&gt; &amp; more", File.ReadAllText(dir + "1_0.html"));
+    }
+
+    [Fact]
+    public void ExtractedPageShowsAccentedLetters()
+    {
+        var test = new Provider();
+        test.AppendVariant();
+        AddQuestion(test.LastVariant, "café naïve");
+        test.Extract(dir);
+        Assert.Contains("café naïve", WebUtility.HtmlDecode(File.ReadAllText(dir + "0_0.html")));
     }
 
     [Fact]

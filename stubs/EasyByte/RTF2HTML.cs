@@ -172,7 +172,9 @@ namespace EasyByte
             if (Links == "yes")
                 s = Regex.Replace(s, @"\b(?:https?://|ftp://|www\.)[^\s<>&]+", m =>
                     "<a href=\"" + (m.Value.StartsWith("www.") ? "http://" : "") + m.Value + "\">" + m.Value + "</a>");
-            return s;
+            // Characters outside ASCII become numeric references, so the page is plain ASCII.
+            return Regex.Replace(s, @"[\uD800-\uDBFF][\uDC00-\uDFFF]|[^\x00-\x7F]", m =>
+                "&#" + (m.Length == 2 ? char.ConvertToUtf32(m.Value[0], m.Value[1]) : m.Value[0]) + ";");
         }
 
         string Page(string body)
