@@ -22,10 +22,11 @@ Public NotInheritable Class FTPUtilityService
 
     Protected Overrides Sub OnStart(ByVal args() As String)
         EventLog.WriteEntry(ErrorMessages.START_MESSAGE)
+        Dim exeFolder As String = Path.GetDirectoryName(GetType(FTPUtilityService).Assembly.Location)
         Dim sites As XmlNodeList
         Try
             Dim doc As New XmlDocument
-            doc.Load(Settings.SitesFile)
+            doc.Load(Path.Combine(exeFolder, Settings.SitesFile))
             sites = doc.SelectNodes("//" & Settings.ConfigNodeName)
         Catch ex As XmlException
             EventLog.WriteEntry(ErrorMessages.INVALID_CONFIG_FILE & Settings.SitesFile & ": " & ex.Message, EventLogEntryType.Error)
@@ -41,7 +42,7 @@ Public NotInheritable Class FTPUtilityService
             Try
                 Dim controller As New GVCFTPUtility13.FTPController With {
                     .ServerAddress = site("Address").InnerText, .UserName = site("UserName").InnerText,
-                    .Password = site("Password").InnerText, .LocalFolder = site("LocalFolder").InnerText}
+                    .Password = site("Password").InnerText, .LocalFolder = Path.Combine(exeFolder, site("LocalFolder").InnerText)}
                 For Each folder As XmlNode In site.SelectNodes("Folder")
                     Dim timer As New TimerWithFTPController With {.FTPController = controller,
                         .SourcePath = folder.InnerText, .Interval = CDbl(site("Interval").InnerText)}

@@ -66,10 +66,11 @@ Public Class ServiceTests
         Return String.Join(vbLf, Array.ConvertAll(Directory.GetFiles(dir, "*.log", SearchOption.AllDirectories), AddressOf File.ReadAllText))
     End Function
 
-    ' Starts the built exe under mono-service, working folder = root (so Sites.xml is read from there).
-    Private Sub StartService()
-        Dim exe As String = GetType(RemarkFTPUtility13.FTPUtilityService).Assembly.Location
-        Dim info As New ProcessStartInfo("mono-service", $"--no-daemon -l:{root}/svc.lock -d:{root} {exe}") With {.UseShellExecute = False}
+    ' Starts a copy of the built exe in root (beside Sites.xml) under mono-service, working folder = root unless given.
+    Private Sub StartService(Optional ByVal workFolder As String = Nothing)
+        Dim exe As String = Path.Combine(root, "RemarkFTPUtility13.exe")
+        File.Copy(GetType(RemarkFTPUtility13.FTPUtilityService).Assembly.Location, exe)
+        Dim info As New ProcessStartInfo("mono-service", $"--no-daemon -l:{root}/svc.lock -d:{If(workFolder, root)} {exe}") With {.UseShellExecute = False}
         info.EnvironmentVariables("MONO_EVENTLOG_TYPE") = "local:" & Path.Combine(root, "evlog")
         service = Process.Start(info)
     End Sub
@@ -116,7 +117,8 @@ Public Class ServiceTests
     Public Sub StopStopsTheTimers()
         WriteSites(Site("secret"))
         Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", "local:" & Path.Combine(root, "evlog"))
-        Environment.CurrentDirectory = root
+        Dim settings As Object = GetType(RemarkFTPUtility13.FTPUtilityService).Assembly.GetType("RemarkFTPUtility13.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        settings("SitesFile") = Path.Combine(root, "Sites.xml")
         Dim svc As New RemarkFTPUtility13.FTPUtilityService
         Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         GetType(RemarkFTPUtility13.FTPUtilityService).GetMethod("OnStart", flags).Invoke(svc, {New String() {}})
@@ -127,7 +129,28 @@ Public Class ServiceTests
         File.WriteAllText(Path.Combine(root, "ftp", "inbox", "b.txt"), "two")
         Thread.Sleep(1000)
         Assert.False(File.Exists(Path.Combine(root, "local", "b.txt")))
-        Environment.CurrentDirectory = Path.GetTempPath()
+        settings("SitesFile") = "Sites.xml"
+    End Sub
+
+    <Fact>
+    Public Sub ReadsTheSitesBesideTheExeWhenStartedElsewhere()
+        Directory.CreateDirectory(Path.Combine(root, "ftp", "outbox"))
+        File.WriteAllText(Path.Combine(root, "ftp", "inbox", "a.txt"), "one")
+        File.WriteAllText(Path.Combine(root, "ftp", "outbox", "b.txt"), "two")
+        WriteSites(Site("secret").Replace($"{root}/local", "local").Replace("</Folder>", "</Folder><Folder>outbox</Folder>"))
+        StartService("/")
+        Assert.True(WaitFor(Function() File.Exists(Path.Combine(root, "local", "a.txt")) AndAlso File.Exists(Path.Combine(root, "local", "b.txt"))), EventLogText())
+    End Sub
+
+    <Fact>
+    Public Sub TakesTheFilesListedAfterASubFolderAndLeavesIt()
+        Directory.CreateDirectory(Path.Combine(root, "ftp", "inbox", "m"))
+        File.WriteAllText(Path.Combine(root, "ftp", "inbox", "a.txt"), "one")
+        File.WriteAllText(Path.Combine(root, "ftp", "inbox", "z.txt"), "two")
+        WriteSites(Site("secret"))
+        StartService()
+        Assert.True(WaitFor(Function() File.Exists(Path.Combine(root, "local", "a.txt")) AndAlso File.Exists(Path.Combine(root, "local", "z.txt"))), EventLogText())
+        Assert.True(Directory.Exists(Path.Combine(root, "ftp", "inbox", "m")))
     End Sub
 
 End Class

@@ -25,14 +25,20 @@ Namespace Global.GVCFTPUtility13
                     If name <> "" Then names.Add(name)
                 Loop
             End Using
+            Dim taken As Integer
             For Each name As String In names
-                Using response As WebResponse = CreateRequest(folderUri & name, WebRequestMethods.Ftp.DownloadFile).GetResponse(),
-                      target As New FileStream(Path.Combine(LocalFolder, name), FileMode.Create)
-                    response.GetResponseStream().CopyTo(target)
-                End Using
+                Try
+                    Using response As WebResponse = CreateRequest(folderUri & name, WebRequestMethods.Ftp.DownloadFile).GetResponse(),
+                          target As New FileStream(Path.Combine(LocalFolder, name), FileMode.Create)
+                        response.GetResponseStream().CopyTo(target)
+                    End Using
+                Catch ex As WebException When CType(ex.Response, FtpWebResponse)?.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable
+                    Continue For ' a sub-folder cannot be downloaded (550): it is left on the site
+                End Try
                 CreateRequest(folderUri & name, WebRequestMethods.Ftp.DeleteFile).GetResponse().Close()
+                taken += 1
             Next
-            Return names.Count
+            Return taken
         End Function
 
         Private Function CreateRequest(ByVal uri As String, ByVal method As String) As FtpWebRequest

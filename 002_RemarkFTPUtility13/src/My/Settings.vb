@@ -1,7 +1,7 @@
 Namespace My
 
     ' The settings the service's start reads: the sites file (a relative path is taken from the
-    ' service's working folder) and the node names of one site in it.
+    ' folder that holds the service's exe) and the node names of one site in it.
     Partial Friend NotInheritable Class MySettings
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("Sites.xml")> _
