@@ -19,6 +19,10 @@ Public Class Form1
         ' changeFont stays False while the combos are synced, so their SelectedIndexChanged
         ' handlers do not push a font back into rtf1.
         changeFont = False
+        ' Mono keeps the length of the last Select(start, length) after the caret has moved, and
+        ' SelectionFont then reads one character on: past an empty last line it throws. Setting 0
+        ' on an empty selection forgets that length.
+        If rtf1.SelectionLength = 0 Then rtf1.SelectionLength = 0
         ' SelectionFont is Nothing when the selection spans several fonts; every button and both
         ' combos are then cleared.
         If Not rtf1.SelectionFont Is Nothing Then
@@ -98,8 +102,11 @@ Public Class Form1
             ' This only advances i by one; the Math.Min result is discarded.
             Math.Min(System.Threading.Interlocked.Increment(i), i - 1)
         End While
-        rtfHidden.Select(0, rtfHidden.Text.Length)
-        rtf1.SelectedRtf = rtfHidden.SelectedRtf
+        ' Mono's SelectedRtf adds a \par when the selection ends inside a line's last run, so the
+        ' copy may hold one line end more than was selected: only the selected characters go back,
+        ' and with nothing selected nothing does (an empty insert on an empty last line throws).
+        rtfHidden.Select(0, sLen)
+        If sLen > 0 Then rtf1.SelectedRtf = rtfHidden.SelectedRtf
         ' Restores the original selection so the toolbar reflects the text the user still sees
         ' selected.
         rtf1.Select(sStart, sLen)

@@ -66,6 +66,35 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub StyleButtonsLeaveTheCaretFree()
+        ' Like ReadMe.rtf, the text ends in a paragraph mark, so its last line is empty.
+        f.rtf1.Rtf = "{\rtf1 one two\par}"
+        ' Keys go through the message loop, which hands an exception to Application.ThreadException.
+        Dim thrown As Exception = Nothing
+        Dim record As Threading.ThreadExceptionEventHandler = Sub(s, e) thrown = e.Exception
+        AddHandler Application.ThreadException, record
+        MakeActive(f)
+        f.rtf1.Focus()
+        f.rtf1.Select(0, 3)
+        Tool("boldToolStripButton").PerformClick()
+        SendKeys.Send("^{END}")
+        Application.DoEvents()
+        ' With nothing selected there is nothing to restyle.
+        Tool("boldToolStripButton").PerformClick()
+        f.rtf1.Select(4, 3)
+        Tool("italicToolStripButton").PerformClick()
+        SendKeys.Send("^{END}")
+        Application.DoEvents()
+        RemoveHandler Application.ThreadException, record
+        Assert.Null(thrown)
+        Assert.Equal("one two" & vbLf, f.rtf1.Text)
+        f.rtf1.Select(0, 3)
+        Assert.Equal(FontStyle.Bold, f.rtf1.SelectionFont.Style)
+        f.rtf1.Select(4, 3)
+        Assert.Equal(FontStyle.Italic, f.rtf1.SelectionFont.Style)
+    End Sub
+
+    <Fact>
     Public Sub CombosSetFontAndSize()
         f.rtf1.Select(4, 3)
         f.cmbsize.SelectedItem = 20
