@@ -30,7 +30,6 @@ Partial Class Form1
         Me.underlineToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.copyToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.cutToolStripButton = New System.Windows.Forms.ToolStripButton
-        Me.rtfHidden = New System.Windows.Forms.RichTextBox
         Me.pasteToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.toolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
         Me.alignRightToolStripButton = New System.Windows.Forms.ToolStripButton
@@ -161,21 +160,6 @@ Partial Class Form1
         Me.cutToolStripButton.Name = "cutToolStripButton"
         Me.cutToolStripButton.Size = New System.Drawing.Size(23, 22)
         Me.cutToolStripButton.Text = "C&ut"
-        '
-        'rtfHidden
-        '
-        Me.rtfHidden.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-                    Or System.Windows.Forms.AnchorStyles.Left) _
-                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.rtfHidden.BackColor = System.Drawing.Color.White
-        Me.rtfHidden.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.rtfHidden.Location = New System.Drawing.Point(608, 202)
-        Me.rtfHidden.Margin = New System.Windows.Forms.Padding(4)
-        Me.rtfHidden.Name = "rtfHidden"
-        Me.rtfHidden.Size = New System.Drawing.Size(311, 309)
-        Me.rtfHidden.TabIndex = 55
-        Me.rtfHidden.Text = ""
-        Me.rtfHidden.Visible = False
         '
         'pasteToolStripButton
         '
@@ -554,7 +538,6 @@ Partial Class Form1
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1033, 642)
         Me.Controls.Add(Me.web1)
-        Me.Controls.Add(Me.rtfHidden)
         Me.Controls.Add(Me.toolStrip1)
         Me.Controls.Add(Me.chkXHTML)
         Me.Controls.Add(Me.cmdload)
@@ -591,7 +574,6 @@ Partial Class Form1
     Private WithEvents underlineToolStripButton As System.Windows.Forms.ToolStripButton
     Private WithEvents copyToolStripButton As System.Windows.Forms.ToolStripButton
     Private WithEvents cutToolStripButton As System.Windows.Forms.ToolStripButton
-    Public WithEvents rtfHidden As System.Windows.Forms.RichTextBox
     Private WithEvents pasteToolStripButton As System.Windows.Forms.ToolStripButton
     Private WithEvents toolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Private WithEvents alignRightToolStripButton As System.Windows.Forms.ToolStripButton

@@ -75,38 +75,43 @@ Public Class Form1
     End Sub 'UpdateTextInfo
 
     ''' <summary>
-    ''' Applies or removes one style bit character by character, so a selection that mixes fonts and
-    ''' sizes keeps each character's own family and size.
+    ''' Applies or removes one style bit run by run, so a selection that mixes fonts and sizes keeps
+    ''' each character's own family and size.
     ''' </summary>
     Private Sub ChangeControlFont(ByVal style As FontStyle, ByVal [add] As Boolean)
-        ' Works on a hidden copy of the selection so rtf1 receives a single replacement instead of
-        ' one change per character.
-        rtfHidden.Rtf = rtf1.SelectedRtf
+        ' Styles rtf1's own characters in place: Mono's SelectedRtf setter throws on a selection
+        ' that ends the text's last line or crosses a line break, and reorders the text.
         Dim i As Integer
-        Dim len As Integer = rtfHidden.Text.Length
-        Dim sLen As Integer = rtf1.SelectionLength
-        ' Selection is saved first because assigning SelectedRtf below moves the caret to the end
-        ' of the inserted text.
+        ' Mono's SelectionLength counts each line break twice, so the length is taken from the
+        ' selected text.
+        Dim selected As String = rtf1.SelectedText
+        Dim sLen As Integer = selected.Length
+        ' Selection is saved first because selecting each run below moves it.
         Dim sStart As Integer = rtf1.SelectionStart
         i = 0
-        While i < len
-            rtfHidden.Select(i, 1)
-            Dim currFont As Font = rtfHidden.SelectionFont
-            Dim newFontStyle As FontStyle = currFont.Style
-            If [add] Then
-                newFontStyle = newFontStyle Or style
-            Else
-                newFontStyle = newFontStyle And Not style
+        While i < sLen
+            ' A run is the characters of one line that share a font, so each run stays whole. Line
+            ' breaks are left out: Mono styles one character too many when a selection crosses one.
+            Dim runLen As Integer = 1
+            If selected(i) <> vbLf Then
+                rtf1.Select(sStart + i, 1)
+                Dim currFont As Font = rtf1.SelectionFont
+                Do While i + runLen < sLen AndAlso selected(i + runLen) <> vbLf
+                    rtf1.Select(sStart + i + runLen, 1)
+                    If Not currFont.Equals(rtf1.SelectionFont) Then Exit Do
+                    runLen += 1
+                Loop
+                Dim newFontStyle As FontStyle = currFont.Style
+                If [add] Then
+                    newFontStyle = newFontStyle Or style
+                Else
+                    newFontStyle = newFontStyle And Not style
+                End If
+                rtf1.Select(sStart + i, runLen)
+                rtf1.SelectionFont = New Font(currFont.FontFamily, currFont.Size, newFontStyle)
             End If
-            rtfHidden.SelectionFont = New Font(currFont.FontFamily, currFont.Size, newFontStyle)
-            ' This only advances i by one; the Math.Min result is discarded.
-            Math.Min(System.Threading.Interlocked.Increment(i), i - 1)
+            i += runLen
         End While
-        ' Mono's SelectedRtf adds a \par when the selection ends inside a line's last run, so the
-        ' copy may hold one line end more than was selected: only the selected characters go back,
-        ' and with nothing selected nothing does (an empty insert on an empty last line throws).
-        rtfHidden.Select(0, sLen)
-        If sLen > 0 Then rtf1.SelectedRtf = rtfHidden.SelectedRtf
         ' Restores the original selection so the toolbar reflects the text the user still sees
         ' selected.
         rtf1.Select(sStart, sLen)
@@ -477,7 +482,7 @@ Public Class Form1
                 ChangeControlFont(FontStyle.Bold, False)
             End If
             ' Resyncs the button with what the selection actually holds after the change.
-            boldToolStripButton.Checked = rtf1.SelectionFont.Bold
+            If Not rtf1.SelectionFont Is Nothing Then boldToolStripButton.Checked = rtf1.SelectionFont.Bold
         End If
     End Sub 'boldToolStripButton_Click
 
@@ -488,7 +493,7 @@ Public Class Form1
             Else
                 ChangeControlFont(FontStyle.Italic, False)
             End If
-            italicToolStripButton.Checked = rtf1.SelectionFont.Italic
+            If Not rtf1.SelectionFont Is Nothing Then italicToolStripButton.Checked = rtf1.SelectionFont.Italic
         End If
     End Sub 'italicToolStripButton_Click
 
@@ -499,7 +504,7 @@ Public Class Form1
             Else
                 ChangeControlFont(FontStyle.Underline, False)
             End If
-            underlineToolStripButton.Checked = rtf1.SelectionFont.Underline
+            If Not rtf1.SelectionFont Is Nothing Then underlineToolStripButton.Checked = rtf1.SelectionFont.Underline
         End If
     End Sub 'underlineToolStripButton_Click
 

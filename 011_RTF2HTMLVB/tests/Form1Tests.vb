@@ -95,6 +95,32 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub StyleButtonsOnASelectionAcrossALineBreak()
+        f.rtf1.Rtf = "{\rtf1 one two three\par four five\par}"
+        f.rtf1.Select(8, 10)
+        Tool("boldToolStripButton").PerformClick()
+        Assert.Equal("one two three" & vbLf & "four five" & vbLf, f.rtf1.Text)
+        For Each w As Integer() In {({0, 8, 0}), ({8, 5, 1}), ({14, 4, 1}), ({18, 5, 0})}
+            f.rtf1.Select(w(0), w(1))
+            Assert.Equal(w(2) = 1, f.rtf1.SelectionFont.Bold)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub StyleButtonsOnASelectionThatMixesSizes()
+        f.rtf1.Rtf = "{\rtf1\ansi\deff0{\fonttbl{\f0\fswiss Arial;}}\f0\fs24 one \fs40 two\fs24  three\par four five\par}"
+        f.rtf1.Select(0, 13)
+        Tool("boldToolStripButton").PerformClick()
+        For Each w As Integer() In {({0, 4, 12}), ({4, 3, 20}), ({7, 6, 12})}
+            f.rtf1.Select(w(0), w(1))
+            Assert.Equal(FontStyle.Bold, f.rtf1.SelectionFont.Style)
+            Assert.Equal(CSng(w(2)), f.rtf1.SelectionFont.SizeInPoints)
+        Next
+        f.rtf1.Select(14, 4)
+        Assert.Equal(FontStyle.Regular, f.rtf1.SelectionFont.Style)
+    End Sub
+
+    <Fact>
     Public Sub CombosSetFontAndSize()
         f.rtf1.Select(4, 3)
         f.cmbsize.SelectedItem = 20
