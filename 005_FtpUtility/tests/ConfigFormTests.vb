@@ -64,6 +64,13 @@ Public Class ConfigFormTests
         Assert.Equal(Color.LightBlue, s.Group.Style.BackColor)
         Assert.Equal(Color.Blue, s.Group.Style.BackColor2)
         Assert.Equal(Color.Black, s.Group.Style.TextColor)
+        ' A header in the form's own colour is still taken as the header, and its child follows it.
+        s = New Sample
+        s.Header.BackColor = SystemColors.Control
+        s.OnHeader.BackColor = SystemColors.Control
+        ApplyTheme(s.Form, Color.LightBlue, Color.Navy, Theme.Default)
+        Assert.Equal(Color.Navy, s.Header.BackColor)
+        Assert.Equal(Color.Navy, s.OnHeader.BackColor)
     End Sub
 
     <Theory>

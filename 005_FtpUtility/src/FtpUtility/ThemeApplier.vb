@@ -64,6 +64,7 @@ Namespace FtpUtility
             Dim tabPage As System.Windows.Forms.TabPage
             Dim originalChildBackColor As Color
             Dim innerLoopControl As Control
+            Dim originalBackColor As Color
 
 
             Try
@@ -90,6 +91,9 @@ Namespace FtpUtility
                             ' Orange
                             buttonColorTable = eButtonColor.OrangeWithBackground
                     End Select
+
+                    ' Taken before the reset below, which may already change it.
+                    originalBackColor = theControl.BackColor
 
                     If defaultFormBackColor <> Color.Transparent Then
                         If theControl.BackColor = childOriginalBackColor Then
@@ -120,7 +124,7 @@ Namespace FtpUtility
                                 If String.Compare(theControl.Name, "pnlHeader", True) = 0 Then
                                     ' Remember the original header color
                                     If headerBackColor = Color.Transparent Then
-                                        headerBackColor = theControl.BackColor
+                                        headerBackColor = originalBackColor
                                     End If
 
                                     theControl.BackColor = newHeaderBackColor
