@@ -741,9 +741,8 @@ Module modPublic
             'In the odd case that min and max are the SAME, just return max
             If (iMaxNumber = iMinNumber) Then Return iMaxNumber
 
-            ' The seed is DateTime.Now.Millisecond, 0 to 999. Calls made when the clock shows the
-            ' same millisecond value get the same seed, and for the same range the same number.
-            Dim oRandom As New Random(DateTime.Now.Millisecond)
+            ' One generator serves every call, so calls in quick succession get different numbers.
+            Static oRandom As New Random()
 
             Dim iTemp As Integer
             ' Example: (10, 3) becomes Next(3, 10), which gives 3 to 9. The larger bound is still

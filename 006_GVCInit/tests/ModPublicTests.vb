@@ -189,6 +189,12 @@ Public Class ModPublicTests
             Assert.InRange(RandomNumber(10, 3), 3, 9)
         Next
         Assert.Equal(5, RandomNumber(5, 5))
+        ' Calls in quick succession must not repeat one another's numbers.
+        Dim numbers As New HashSet(Of Integer)
+        For i = 1 To 20
+            numbers.Add(RandomNumber(0, 1000000))
+        Next
+        Assert.True(numbers.Count > 15, numbers.Count & " different numbers in 20 calls")
     End Sub
 
 End Class
