@@ -140,42 +140,44 @@ namespace TestProvider
 
         public void Extract(string path)
         {
-            RichTextBox buffer = new RichTextBox();
-            RTF2HTMLv7 rtf2Html = new RTF2HTMLv7();
-            rtf2Html.CleanRTF = "yes";
-            rtf2Html.XHTMLOutput = "yes";
-            rtf2Html.CleanHTML = "yes";
-            rtf2Html.Links = "yes";
-            rtf2Html.DoDebug = "no";
-            rtf2Html.ConvertImages = "yes";
-            rtf2Html.ImageFolder = path;
-            rtf2Html.ImageFormat = "png";
-            rtf2Html.LicenseKey = "DEMO";
-
-            for (int i = 0; i < variantList.Count; i++)
+            // The text box is disposed when the loop ends or throws, which releases its window handle.
+            using (RichTextBox buffer = new RichTextBox())
             {
-                for (int j = 0; j < variantList[i].QuestionList.Count; j++)
-                {
-                    // Each question's stream may still be positioned at its end from an earlier
-                    // write or load, so rewinding is needed or LoadFile would read nothing.
-                    variantList[i].QuestionList[j].Text.Position = 0;
-                    buffer.LoadFile(variantList[i].QuestionList[j].Text,
-                             RichTextBoxStreamType.RichText);
-                    rtf2Html.RTF_Text = buffer.Rtf;
-                    // Images are named after the question so questions writing into the same
-                    // folder do not share image names.
-                    rtf2Html.ImageName = GetFileName(i, j);
-                    // The converted HTML is written through the text box as plain text so SaveFile
-                    // writes it without RTF markup.
-                    buffer.Text = rtf2Html.ConvertRTF();
-                    // The path is joined by plain concatenation, so it must already end with a
-                    // separator; "C:\out\" with variant 1, question 0 gives "C:\out\1_0.html".
-                    buffer.SaveFile(path + GetFileName(i, j)+".html", RichTextBoxStreamType.PlainText);
-                }
-            }
+                RTF2HTMLv7 rtf2Html = new RTF2HTMLv7();
+                rtf2Html.CleanRTF = "yes";
+                rtf2Html.XHTMLOutput = "yes";
+                rtf2Html.CleanHTML = "yes";
+                rtf2Html.Links = "yes";
+                rtf2Html.DoDebug = "no";
+                rtf2Html.ConvertImages = "yes";
+                rtf2Html.ImageFolder = path;
+                rtf2Html.ImageFormat = "png";
+                rtf2Html.LicenseKey = "DEMO";
 
-            rtf2Html = null;
-            buffer = null;
+                for (int i = 0; i < variantList.Count; i++)
+                {
+                    for (int j = 0; j < variantList[i].QuestionList.Count; j++)
+                    {
+                        // Each question's stream may still be positioned at its end from an earlier
+                        // write or load, so rewinding is needed or LoadFile would read nothing.
+                        variantList[i].QuestionList[j].Text.Position = 0;
+                        buffer.LoadFile(variantList[i].QuestionList[j].Text,
+                                 RichTextBoxStreamType.RichText);
+                        rtf2Html.RTF_Text = buffer.Rtf;
+                        // Images are named after the question so questions writing into the same
+                        // folder do not share image names.
+                        rtf2Html.ImageName = GetFileName(i, j);
+                        // The converted HTML is written through the text box as plain text so SaveFile
+                        // writes it without RTF markup.
+                        buffer.Text = rtf2Html.ConvertRTF();
+                        // The path is joined by plain concatenation, so it must already end with a
+                        // separator; "C:\out\" with variant 1, question 0 gives "C:\out\1_0.html".
+                        buffer.SaveFile(path + GetFileName(i, j)+".html", RichTextBoxStreamType.PlainText);
+                    }
+                }
+
+                rtf2Html = null;
+            }
         }
     }
 
