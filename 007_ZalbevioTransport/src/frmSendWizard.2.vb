@@ -48,9 +48,11 @@ Partial Friend NotInheritable Class frmSendWizard
     ''' throws.
     ''' </summary>
     Public Function GetEmailMessage() As EmailMessage
+        ' Declared before the Try so the Catch can close the attachments already opened.
+        Dim emailMessage As EmailMessage = Nothing
         Try
 
-            Dim emailMessage As New EmailMessage
+            emailMessage = New EmailMessage
             emailMessage.EnableSSL = chkEnableSSL.Checked
             emailMessage.Message.IsBodyHtml = True
             ' The editor content is RTF, so it is converted before being used as the body.
@@ -81,6 +83,7 @@ Partial Friend NotInheritable Class frmSendWizard
                 End If
                 Dim fileName As String
                 Dim zip As New clsZip
+                Dim zipFileNames As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
 
                 If radIndividualFiles.Checked Then
                     For Each item As ListViewItem In lvFiles.Items
@@ -90,7 +93,8 @@ Partial Friend NotInheritable Class frmSendWizard
                         If File.Exists(item.Text) Then
                             ' Each archive is named after the source file name plus ".zip" inside
                             ' the cache folder. For example, report.pdf becomes report.pdf.zip.
-                            fileName = Path.Combine(emailCacheFolder, Path.GetFileName(item.Text) & ".zip")
+                            ' A second file of the same name gets its archive in a sub-folder.
+                            fileName = GetZipFileName(item.Text, zipFileNames)
                             Dim filesToZip As List(Of String) = New List(Of String)
                             filesToZip.Add(item.Text)
                             ' The password is an empty string when the password box is unchecked.
@@ -107,7 +111,7 @@ Partial Friend NotInheritable Class frmSendWizard
                             Dim sSearch As Microsoft.VisualBasic.FileIO.SearchOption = FileIO.SearchOption.SearchTopLevelOnly
                             Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(di, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
                             For Each file As String In ReadOnlyCollectionWildcardFiles
-                                fileName = Path.Combine(emailCacheFolder, Path.GetFileName(file) & ".zip")
+                                fileName = GetZipFileName(file, zipFileNames)
                                 Dim filesToZip As List(Of String) = New List(Of String)
                                 filesToZip.Add(file)
                                 If zip.Zip(fileName, filesToZip, IIf(Not chkZipPassword.Checked, String.Empty, txtZipPassword.Text)) Then
@@ -175,6 +179,8 @@ Partial Friend NotInheritable Class frmSendWizard
             Return emailMessage
 
         Catch ex As Exception
+            ' Closes the files of the attachments added before the failure.
+            If emailMessage IsNot Nothing Then emailMessage.Message.Attachments.Dispose()
             Dim exception As New MELTEDORException.clsException
             If Not String.IsNullOrEmpty(My.Settings.ApplicationName) Then exception.ApplicationName = My.Settings.ApplicationName
             If UseExceptionDialogs Then
@@ -221,11 +227,12 @@ Partial Friend NotInheritable Class frmSendWizard
                 End If
                 Dim fileName As String
                 Dim zip As New clsZip
+                Dim zipFileNames As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
 
                 If radIndividualFiles.Checked Then
                     For Each item As ListViewItem In lvFiles.Items
                         If File.Exists(item.Text) Then
-                            fileName = Path.Combine(emailCacheFolder, Path.GetFileName(item.Text) & ".zip")
+                            fileName = GetZipFileName(item.Text, zipFileNames)
                             Dim filesToZip As List(Of String) = New List(Of String)
                             filesToZip.Add(item.Text)
                             If zip.Zip(fileName, filesToZip, IIf(Not chkZipPassword.Checked, String.Empty, txtZipPassword.Text)) Then
@@ -238,7 +245,7 @@ Partial Friend NotInheritable Class frmSendWizard
                             Dim sSearch As Microsoft.VisualBasic.FileIO.SearchOption = FileIO.SearchOption.SearchTopLevelOnly
                             Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(di, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
                             For Each file As String In ReadOnlyCollectionWildcardFiles
-                                fileName = Path.Combine(emailCacheFolder, Path.GetFileName(file) & ".zip")
+                                fileName = GetZipFileName(file, zipFileNames)
                                 Dim filesToZip As List(Of String) = New List(Of String)
                                 filesToZip.Add(file)
                                 If zip.Zip(fileName, filesToZip, IIf(Not chkZipPassword.Checked, String.Empty, txtZipPassword.Text)) Then

@@ -63,6 +63,19 @@ Partial Friend NotInheritable Class frmSendWizard
         Return Path.Combine(sFolder, sPrefix & Guid.NewGuid.ToString & sExtension)
     End Function
 
+    ''' <summary>
+    ''' Names the archive of one file in per-file zip mode: its file name plus ".zip" in the cache
+    ''' folder, or, when a file of the same name already took that path in this call, the same name
+    ''' in a new sub-folder of it, so no archive overwrites another.
+    ''' </summary>
+    Friend Function GetZipFileName(ByVal sFile As String, ByVal oTaken As HashSet(Of String)) As String
+        Dim sZipFile As String = Path.Combine(emailCacheFolder, Path.GetFileName(sFile) & ".zip")
+        If Not oTaken.Add(sZipFile) Then
+            sZipFile = Path.Combine(Directory.CreateDirectory(GetUniqueFileName(emailCacheFolder, Nothing, Nothing)).FullName, Path.GetFileName(sFile) & ".zip")
+        End If
+        Return sZipFile
+    End Function
+
     Friend Function RTFToHTML(ByVal sRTF As String) As String
         Dim oConverter As New EasyByte.RTF2HTMLv8
         oConverter.RTF_Text = sRTF

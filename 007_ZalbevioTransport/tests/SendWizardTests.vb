@@ -147,14 +147,44 @@ Public Class SendWizardTests
             Assert.Equal({"a.csv", "b.csv", "report.txt"}, oZip.EntryFileNames.OrderBy(Function(s) s))
             Assert.False(oZip("a.csv").UsesEncryption)
         End Using
+
+        ' A second report.txt from another folder gets its own archive instead of overwriting the first.
+        Directory.CreateDirectory(F("sub"))
+        File.WriteAllText(F("sub/report.txt"), "other")
+        oWizard.lvFiles.Items.Add(F("sub/report.txt"))
+        oWizard.radIndividualFiles.Checked = True
+        Dim sTexts = oWizard.GetFTPSession().SendFiles.Cast(Of String).Where(Function(s) s.EndsWith("report.txt.zip")).Select(
+            Function(s)
+                Using oZip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(s), oText As New MemoryStream
+                    oZip("report.txt").Extract(oText)
+                    Return Text.Encoding.UTF8.GetString(oText.ToArray)
+                End Using
+            End Function)
+        Assert.Equal({"other", "report"}, sTexts.OrderBy(Function(s) s))
         Directory.Delete(oWizard.emailCacheFolder, True)
     End Sub
+
+    Private Declare Ansi Function readlink Lib "libc" (ByVal sPath As String, ByVal aBuffer As Byte(), ByVal iSize As IntPtr) As IntPtr
+
+    ' The files this process holds open, as Linux lists them under /proc.
+    Private Shared Function OpenFiles() As String()
+        Return Directory.GetFiles("/proc/self/fd").Select(
+            Function(s)
+                Dim aBuffer(4095) As Byte
+                Return Text.Encoding.UTF8.GetString(aBuffer, 0, Math.Max(0, readlink(s, aBuffer, New IntPtr(aBuffer.Length)).ToInt32))
+            End Function).ToArray
+    End Function
 
     <Fact>
     Public Sub ErrorPaths_BadSender_NoFTPServer_AndNonXMLConfig()
         Dim oWizard As frmSendWizard = Wizard()
         oWizard.txtFrom.Text = "not an address"
         Assert.Null(oWizard.GetEmailMessage())
+        ' A step that fails after the first attachments leaves none of their files open.
+        oWizard.txtFrom.Text = "me@x.org"
+        oWizard.lvFiles.Items.Add(F("missing/*.txt"))
+        Assert.Null(oWizard.GetEmailMessage())
+        Assert.DoesNotContain(F("report.txt"), OpenFiles())
         oWizard.txtServerAddress.Text = "ftp://"
         Assert.Null(oWizard.GetFTPSession())
 
