@@ -151,6 +151,51 @@ public class EditorTests : IDisposable
         Assert.Equal(font.SelectedItem.ToString(), box.SelectionFont.FontFamily.Name);
         Get<ToolStripButton>(edit, "centerAligmentToolStripButton").PerformClick();
         Assert.Equal(HorizontalAlignment.Center, box.SelectionAlignment);
+        // With no family selected, as the caret's sync leaves it for a family missing from the
+        // list, the combo still paints.
+        Exception thrown = null;
+        System.Threading.ThreadExceptionEventHandler record = (s, e) => thrown = e.Exception;
+        Application.ThreadException += record;
+        FieldInfo syncing = typeof(QuestionEditUserControl).GetField("dontChangeSelection", BindingFlags.NonPublic | BindingFlags.Instance);
+        syncing.SetValue(edit, true);
+        font.ComboBox.SelectedIndex = -1;
+        syncing.SetValue(edit, false);
+        font.ComboBox.Refresh();
+        Application.DoEvents();
+        Application.ThreadException -= record;
+        Assert.Null(thrown);
+    }
+
+    static System.Collections.Generic.IEnumerable<Control> Controls(Control parent)
+    {
+        return parent.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Controls(c)));
+    }
+
+    [Fact]
+    public void OpeningAQuestionFileLoadsItAndKeepsItsName()
+    {
+        string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".rtf");
+        File.WriteAllText(file, @"{\rtf1 loaded\par}");
+        QuestionEditUserControl edit = Page.QuestionEditUserControl;
+        // Mono's dialog starts in the folder it last used or, when that is gone, in the desktop
+        // folder, and refuses to open a file while its folder is missing.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory));
+        // A timer answers the open dialog, which runs its own modal loop, with the file's path.
+        using (Timer timer = new Timer { Interval = 300 })
+        {
+            timer.Tick += delegate
+            {
+                Form dialog = Application.OpenForms.Cast<Form>().Last();
+                timer.Stop();
+                Controls(dialog).OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = file;
+                Controls(dialog).OfType<Button>().First(b => b.Text == "Open").PerformClick();
+            };
+            timer.Start();
+            Call(edit, "openFileToolStripButton_Click");
+        }
+        File.Delete(file);
+        Assert.Equal("loaded", Get<RichTextBox>(edit, "mainRichTextBox").Text.TrimEnd('\n'));
+        Assert.Equal(file, edit.FileName);
     }
 
     [Fact]

@@ -77,29 +77,33 @@ namespace TestEditor.UIComponents
 		private void OnDrawFontItems(object sender, DrawItemEventArgs e)
 		{
 			ComboBox comboBox = sender as ComboBox;
-			string text = comboBox.Items[e.Index].ToString();
+			// With no entry selected the edit portion is drawn with index -1 and shows no name.
+			string text = e.Index < 0 ? string.Empty : comboBox.Items[e.Index].ToString();
 			Rectangle bounds = new Rectangle(e.Bounds.Left, e.Bounds.Top, e.Bounds.Width, e.Bounds.Height);
 			if ((e.State & DrawItemState.Selected) == DrawItemState.Selected)
 			{
-				e.Graphics.FillRectangle(new SolidBrush(Color.LightSkyBlue), bounds);
+				e.Graphics.FillRectangle(Brushes.LightSkyBlue, bounds);
 			}
 			else
 			{
-				e.Graphics.FillRectangle(new SolidBrush(Color.White), bounds);
+				e.Graphics.FillRectangle(Brushes.White, bounds);
 			}
 			try
 			{
 				if ((e.State & DrawItemState.ComboBoxEdit) == DrawItemState.ComboBoxEdit)
 				{
 					// The edit portion uses the combo box's own font rather than a preview face.
-					e.Graphics.DrawString(text, comboBox.Font, new SolidBrush(Color.Black), bounds);
+					e.Graphics.DrawString(text, comboBox.Font, Brushes.Black, bounds);
 				}
 				else
 				{
 					// Each list entry is previewed in its own face at 10pt. Families that cannot
 					// form a regular Font throw here, and the empty catch leaves that item with
 					// only its background.
-					e.Graphics.DrawString(text, new Font(text, 10f), new SolidBrush(Color.Black), bounds);
+					using (Font font = new Font(text, 10f))
+					{
+						e.Graphics.DrawString(text, font, Brushes.Black, bounds);
+					}
 				}
 			}
 			catch
@@ -124,8 +128,15 @@ namespace TestEditor.UIComponents
 				{
 					fontStyle |= style;
 				}
-				// Font is immutable, so a new one is built with the same family and size.
-				this.mainRichTextBox.SelectionFont = new Font(selectionFont.FontFamily, selectionFont.Size, fontStyle);
+				// Font is immutable, so a new one is built with the same family and size. A family that
+				// lacks the new style makes the constructor throw, and the selection keeps its font.
+				try
+				{
+					this.mainRichTextBox.SelectionFont = new Font(selectionFont.FontFamily, selectionFont.Size, fontStyle);
+				}
+				catch (ArgumentException)
+				{
+				}
 			}
 		}
 		private void positionRTFChange()
@@ -167,7 +178,15 @@ namespace TestEditor.UIComponents
 			if (this.mainRichTextBox.SelectionFont != null && !this.dontChangeSelection)
 			{
 				Font selectionFont = this.mainRichTextBox.SelectionFont;
-				this.mainRichTextBox.SelectionFont = new Font(this.fontToolStripComboBox.ComboBox.SelectedItem.ToString(), this.mainRichTextBox.SelectionFont.Size, selectionFont.Style);
+				// A family that lacks the selection's style makes the constructor throw, and the
+				// selection keeps its font.
+				try
+				{
+					this.mainRichTextBox.SelectionFont = new Font(this.fontToolStripComboBox.ComboBox.SelectedItem.ToString(), this.mainRichTextBox.SelectionFont.Size, selectionFont.Style);
+				}
+				catch (ArgumentException)
+				{
+				}
 			}
 		}
 		private void setScript(bool enable, bool super)
@@ -211,10 +230,13 @@ namespace TestEditor.UIComponents
 				{
 					// RichTextBox has no direct image insert, so the picture goes through the
 					// clipboard and Paste puts it at the caret. This replaces whatever the
-					// clipboard held.
-					Image dataObject = Image.FromFile(openFileDialog.FileName);
-					Clipboard.SetDataObject(dataObject);
-					this.mainRichTextBox.Paste();
+					// clipboard held. The clipboard takes a copy, so the image and its file are
+					// released after the paste.
+					using (Image dataObject = Image.FromFile(openFileDialog.FileName))
+					{
+						Clipboard.SetDataObject(dataObject, true);
+						this.mainRichTextBox.Paste();
+					}
 				}
 			}
 			finally
@@ -237,6 +259,7 @@ namespace TestEditor.UIComponents
 					{
 						// Load errors are shown as a message instead of escaping the handler.
 						this.mainRichTextBox.LoadFile(openFileDialog.FileName);
+						this.fileName = openFileDialog.FileName;
 					}
 					catch (Exception exception)
 					{
