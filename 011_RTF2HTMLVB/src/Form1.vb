@@ -2,8 +2,7 @@ Imports EasyByte
 
 Public Class Form1
     ''' <summary>
-    ''' Last family and size are kept so a change in either combo can build a complete Font from
-    ''' both.
+    ''' Last family and size, as picked in the combos or read at the caret.
     ''' </summary>
     Dim lastFontFamily As String = "Times New Roman"
     Dim lastFontSize As Single = 10
@@ -75,10 +74,10 @@ Public Class Form1
     End Sub 'UpdateTextInfo
 
     ''' <summary>
-    ''' Applies or removes one style bit run by run, so a selection that mixes fonts and sizes keeps
-    ''' each character's own family and size.
+    ''' Applies or removes one style bit run by run, and sets the family or the size where one is
+    ''' given, so a selection that mixes fonts, sizes and styles keeps each character's own otherwise.
     ''' </summary>
-    Private Sub ChangeControlFont(ByVal style As FontStyle, ByVal [add] As Boolean)
+    Private Sub ChangeControlFont(ByVal style As FontStyle, ByVal [add] As Boolean, Optional ByVal family As String = Nothing, Optional ByVal size As Single = 0)
         ' Styles rtf1's own characters in place: Mono's SelectedRtf setter throws on a selection
         ' that ends the text's last line or crosses a line break, and reorders the text.
         Dim i As Integer
@@ -108,13 +107,19 @@ Public Class Form1
                     newFontStyle = newFontStyle And Not style
                 End If
                 rtf1.Select(sStart + i, runLen)
-                rtf1.SelectionFont = New Font(currFont.FontFamily, currFont.Size, newFontStyle)
+                rtf1.SelectionFont = New Font(If(family, currFont.FontFamily.Name), If(size > 0, size, currFont.Size), newFontStyle)
             End If
             i += runLen
         End While
-        ' Restores the original selection so the toolbar reflects the text the user still sees
-        ' selected.
-        rtf1.Select(sStart, sLen)
+        If sLen = 0 Then
+            ' With no selection, the caret's font changes, for the text typed next.
+            Dim caretFont As Font = rtf1.SelectionFont
+            rtf1.SelectionFont = New Font(If(family, caretFont.FontFamily.Name), If(size > 0, size, caretFont.Size), If([add], caretFont.Style Or style, caretFont.Style And Not style))
+        Else
+            ' Restores the original selection so the toolbar reflects the text the user still sees
+            ' selected.
+            rtf1.Select(sStart, sLen)
+        End If
         rtf1.Focus()
     End Sub 'ChangeControlFont
 
@@ -199,9 +204,13 @@ Public Class Form1
             dlgRTFDialogsSave.FileName = dlgRTFDialogsOpen.FileName
             'read in rich text file
             Try
-                ' LoadFile(String) expects RTF, so a plain text file raises and lands in the
-                ' message box.
-                rtf1.LoadFile(dlgRTFDialogsOpen.FileName)
+                ' As on saving, the name's ending picks the format: LoadFile(String) expects RTF, so
+                ' any other file is read as plain text.
+                If dlgRTFDialogsOpen.FileName.ToUpper.EndsWith("RTF") Then
+                    rtf1.LoadFile(dlgRTFDialogsOpen.FileName)
+                Else
+                    rtf1.LoadFile(dlgRTFDialogsOpen.FileName, RichTextBoxStreamType.PlainText)
+                End If
             Catch myError As Exception
                 MessageBox.Show(myError.Message, "An Error has occurred", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
@@ -458,9 +467,8 @@ Public Class Form1
     Private Sub cmbfont_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbfont.SelectedIndexChanged
         If changeFont Then
             lastFontFamily = Convert.ToString(cmbfont.SelectedItem)
-            ' New Font(name, size) has regular style, so choosing a family clears bold, italic and
-            ' underline on the selection.
-            rtf1.SelectionFont = New Font(lastFontFamily, lastFontSize)
+            ' Only the family changes; each run keeps its own size and style.
+            ChangeControlFont(FontStyle.Regular, True, lastFontFamily)
         End If
     End Sub 'cmbfont_SelectedIndexChanged
 
@@ -468,7 +476,8 @@ Public Class Form1
         If changeFont Then
             ' cmbsize holds Integers, so the string round trip always parses a whole number.
             lastFontSize = Single.Parse(Convert.ToString(cmbsize.SelectedItem))
-            rtf1.SelectionFont = New Font(lastFontFamily, lastFontSize)
+            ' Only the size changes; each run keeps its own family and style.
+            ChangeControlFont(FontStyle.Regular, True, Nothing, lastFontSize)
         End If
     End Sub 'cmbsize_SelectedIndexChanged
 

@@ -79,7 +79,7 @@ Public Class Form1Tests
         Tool("boldToolStripButton").PerformClick()
         SendKeys.Send("^{END}")
         Application.DoEvents()
-        ' With nothing selected there is nothing to restyle.
+        ' With nothing selected only the caret's font changes.
         Tool("boldToolStripButton").PerformClick()
         f.rtf1.Select(4, 3)
         Tool("italicToolStripButton").PerformClick()
@@ -127,6 +127,20 @@ Public Class Form1Tests
         f.cmbfont.SelectedIndex = f.cmbfont.Items.Count - 1
         Assert.Equal(20.0F, f.rtf1.SelectionFont.SizeInPoints)
         Assert.Equal(CStr(f.cmbfont.SelectedItem), f.rtf1.SelectionFont.Name)
+        ' On bold text and mixed sizes, a family keeps each run's size and style, and a size keeps
+        ' each run's style.
+        f.rtf1.Rtf = "{\rtf1\ansi\deff0{\fonttbl{\f0\fswiss Arial;}}\f0\fs24\b one\b0  \fs40 two\par}"
+        f.rtf1.Select(0, 7)
+        f.cmbfont.SelectedIndex = 0
+        Dim family As String = CStr(f.cmbfont.Items(0))
+        For Each w As Object() In {({0, FontStyle.Bold, 12.0F, family}), ({4, FontStyle.Regular, 20.0F, family})}
+            f.rtf1.Select(CInt(w(0)), 3)
+            Assert.Equal(w.Skip(1), {f.rtf1.SelectionFont.Style, f.rtf1.SelectionFont.SizeInPoints, f.rtf1.SelectionFont.Name})
+        Next
+        f.rtf1.Select(0, 7)
+        f.cmbsize.SelectedItem = 30
+        f.rtf1.Select(0, 3)
+        Assert.Equal({FontStyle.Bold, 30.0F}, {f.rtf1.SelectionFont.Style, f.rtf1.SelectionFont.SizeInPoints})
     End Sub
 
     <Fact>
@@ -162,6 +176,29 @@ Public Class Form1Tests
     Private Sub Press(name As String)
         Tool(name).PerformClick()
         Application.DoEvents()
+    End Sub
+
+    Private Shared Function Controls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Controls(c)))
+    End Function
+
+    <Fact>
+    Public Sub LoadFileReadsATextFileAsPlainText()
+        Dim file As String = temp & Guid.NewGuid.ToString("N") & ".txt"
+        IO.File.WriteAllText(file, "one" & vbLf & "two")
+        ' A timer answers the open dialog, which runs its own modal loop, with the file's path.
+        Using timer As New Timer With {.Interval = 300}
+            AddHandler timer.Tick, Sub()
+                                       timer.Stop()
+                                       Dim dialog As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+                                       Controls(dialog).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                       Controls(dialog).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+                                   End Sub
+            timer.Start()
+            f.cmdload.PerformClick()
+        End Using
+        IO.File.Delete(file)
+        Assert.Equal("one" & vbLf & "two", f.rtf1.Text.TrimEnd(CChar(vbLf)))
     End Sub
 
     <Fact>
