@@ -121,7 +121,7 @@ namespace DZACTXLib
             this.m_ConnectionPointContainer = (IConnectionPointContainer)container;
         }
 
-        public void add_ZipMajorStatus(_dzactxEvents_ZipMajorStatusEventHandler hander)
+        public void add_ZipMajorStatus(_dzactxEvents_ZipMajorStatusEventHandler handler)
         {
             // Add and remove lock on the provider instance, so building, changing and tearing down
             // the helper list and connection point happen one at a time.
@@ -145,7 +145,7 @@ namespace DZACTXLib
                 // in the sink method.
                 this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
                 obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMajorStatusDelegate = hander;
+                obj2.m_ZipMajorStatusDelegate = handler;
                 this.m_aEventSinkHelpers.Add(obj2);
             }
             finally
@@ -154,7 +154,7 @@ namespace DZACTXLib
             }
         }
 
-        public void add_ZipMemToMemCallback(_dzactxEvents_ZipMemToMemCallbackEventHandler hander)
+        public void add_ZipMemToMemCallback(_dzactxEvents_ZipMemToMemCallbackEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -167,7 +167,7 @@ namespace DZACTXLib
                 int pdwCookie = 0;
                 this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
                 obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMemToMemCallbackDelegate = hander;
+                obj2.m_ZipMemToMemCallbackDelegate = handler;
                 this.m_aEventSinkHelpers.Add(obj2);
             }
             finally
@@ -176,7 +176,7 @@ namespace DZACTXLib
             }
         }
 
-        public void add_ZipMemToMemCallback1(_dzactxEvents_ZipMemToMemCallback1EventHandler hander)
+        public void add_ZipMemToMemCallback1(_dzactxEvents_ZipMemToMemCallback1EventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -189,7 +189,7 @@ namespace DZACTXLib
                 int pdwCookie = 0;
                 this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
                 obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMemToMemCallback1Delegate = hander;
+                obj2.m_ZipMemToMemCallback1Delegate = handler;
                 this.m_aEventSinkHelpers.Add(obj2);
             }
             finally
@@ -198,7 +198,7 @@ namespace DZACTXLib
             }
         }
 
-        public void add_ZipMessageCallback(_dzactxEvents_ZipMessageCallbackEventHandler hander)
+        public void add_ZipMessageCallback(_dzactxEvents_ZipMessageCallbackEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -211,7 +211,7 @@ namespace DZACTXLib
                 int pdwCookie = 0;
                 this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
                 obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMessageCallbackDelegate = hander;
+                obj2.m_ZipMessageCallbackDelegate = handler;
                 this.m_aEventSinkHelpers.Add(obj2);
             }
             finally
@@ -220,7 +220,7 @@ namespace DZACTXLib
             }
         }
 
-        public void add_ZipMinorStatus(_dzactxEvents_ZipMinorStatusEventHandler hander)
+        public void add_ZipMinorStatus(_dzactxEvents_ZipMinorStatusEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -233,7 +233,7 @@ namespace DZACTXLib
                 int pdwCookie = 0;
                 this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
                 obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMinorStatusDelegate = hander;
+                obj2.m_ZipMinorStatusDelegate = handler;
                 this.m_aEventSinkHelpers.Add(obj2);
             }
             finally
@@ -242,7 +242,7 @@ namespace DZACTXLib
             }
         }
 
-        public void add_ZipRenameCallback(_dzactxEvents_ZipRenameCallbackEventHandler hander)
+        public void add_ZipRenameCallback(_dzactxEvents_ZipRenameCallbackEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -255,7 +255,7 @@ namespace DZACTXLib
                 int pdwCookie = 0;
                 this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
                 obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipRenameCallbackDelegate = hander;
+                obj2.m_ZipRenameCallbackDelegate = handler;
                 this.m_aEventSinkHelpers.Add(obj2);
             }
             finally
@@ -264,7 +264,7 @@ namespace DZACTXLib
             }
         }
 
-        public void add_ZipRenameCallbackEX(_dzactxEvents_ZipRenameCallbackEXEventHandler hander)
+        public void add_ZipRenameCallbackEX(_dzactxEvents_ZipRenameCallbackEXEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -277,7 +277,7 @@ namespace DZACTXLib
                 int pdwCookie = 0;
                 this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
                 obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipRenameCallbackEXDelegate = hander;
+                obj2.m_ZipRenameCallbackEXDelegate = handler;
                 this.m_aEventSinkHelpers.Add(obj2);
             }
             finally
@@ -311,7 +311,7 @@ namespace DZACTXLib
         /// twice needs two removals, and removing a handler that was never added, or removing
         /// before any add, does nothing.
         /// </summary>
-        public void remove_ZipMajorStatus(_dzactxEvents_ZipMajorStatusEventHandler hander)
+        public void remove_ZipMajorStatus(_dzactxEvents_ZipMajorStatusEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -322,7 +322,7 @@ namespace DZACTXLib
                     for (int i = 0; i < count; i++)
                     {
                         _dzactxEvents_SinkHelper helper = (_dzactxEvents_SinkHelper)this.m_aEventSinkHelpers[i];
-                        if ((helper.m_ZipMajorStatusDelegate != null) && helper.m_ZipMajorStatusDelegate.Equals(hander))
+                        if ((helper.m_ZipMajorStatusDelegate != null) && helper.m_ZipMajorStatusDelegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -348,7 +348,7 @@ namespace DZACTXLib
             }
         }
 
-        public void remove_ZipMemToMemCallback(_dzactxEvents_ZipMemToMemCallbackEventHandler hander)
+        public void remove_ZipMemToMemCallback(_dzactxEvents_ZipMemToMemCallbackEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -359,7 +359,7 @@ namespace DZACTXLib
                     for (int i = 0; i < count; i++)
                     {
                         _dzactxEvents_SinkHelper helper = (_dzactxEvents_SinkHelper)this.m_aEventSinkHelpers[i];
-                        if ((helper.m_ZipMemToMemCallbackDelegate != null) && helper.m_ZipMemToMemCallbackDelegate.Equals(hander))
+                        if ((helper.m_ZipMemToMemCallbackDelegate != null) && helper.m_ZipMemToMemCallbackDelegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -380,7 +380,7 @@ namespace DZACTXLib
             }
         }
 
-        public void remove_ZipMemToMemCallback1(_dzactxEvents_ZipMemToMemCallback1EventHandler hander)
+        public void remove_ZipMemToMemCallback1(_dzactxEvents_ZipMemToMemCallback1EventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -391,7 +391,7 @@ namespace DZACTXLib
                     for (int i = 0; i < count; i++)
                     {
                         _dzactxEvents_SinkHelper helper = (_dzactxEvents_SinkHelper)this.m_aEventSinkHelpers[i];
-                        if ((helper.m_ZipMemToMemCallback1Delegate != null) && helper.m_ZipMemToMemCallback1Delegate.Equals(hander))
+                        if ((helper.m_ZipMemToMemCallback1Delegate != null) && helper.m_ZipMemToMemCallback1Delegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -412,7 +412,7 @@ namespace DZACTXLib
             }
         }
 
-        public void remove_ZipMessageCallback(_dzactxEvents_ZipMessageCallbackEventHandler hander)
+        public void remove_ZipMessageCallback(_dzactxEvents_ZipMessageCallbackEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -423,7 +423,7 @@ namespace DZACTXLib
                     for (int i = 0; i < count; i++)
                     {
                         _dzactxEvents_SinkHelper helper = (_dzactxEvents_SinkHelper)this.m_aEventSinkHelpers[i];
-                        if ((helper.m_ZipMessageCallbackDelegate != null) && helper.m_ZipMessageCallbackDelegate.Equals(hander))
+                        if ((helper.m_ZipMessageCallbackDelegate != null) && helper.m_ZipMessageCallbackDelegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -444,7 +444,7 @@ namespace DZACTXLib
             }
         }
 
-        public void remove_ZipMinorStatus(_dzactxEvents_ZipMinorStatusEventHandler hander)
+        public void remove_ZipMinorStatus(_dzactxEvents_ZipMinorStatusEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -455,7 +455,7 @@ namespace DZACTXLib
                     for (int i = 0; i < count; i++)
                     {
                         _dzactxEvents_SinkHelper helper = (_dzactxEvents_SinkHelper)this.m_aEventSinkHelpers[i];
-                        if ((helper.m_ZipMinorStatusDelegate != null) && helper.m_ZipMinorStatusDelegate.Equals(hander))
+                        if ((helper.m_ZipMinorStatusDelegate != null) && helper.m_ZipMinorStatusDelegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -476,7 +476,7 @@ namespace DZACTXLib
             }
         }
 
-        public void remove_ZipRenameCallback(_dzactxEvents_ZipRenameCallbackEventHandler hander)
+        public void remove_ZipRenameCallback(_dzactxEvents_ZipRenameCallbackEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -487,7 +487,7 @@ namespace DZACTXLib
                     for (int i = 0; i < count; i++)
                     {
                         _dzactxEvents_SinkHelper helper = (_dzactxEvents_SinkHelper)this.m_aEventSinkHelpers[i];
-                        if ((helper.m_ZipRenameCallbackDelegate != null) && helper.m_ZipRenameCallbackDelegate.Equals(hander))
+                        if ((helper.m_ZipRenameCallbackDelegate != null) && helper.m_ZipRenameCallbackDelegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -508,7 +508,7 @@ namespace DZACTXLib
             }
         }
 
-        public void remove_ZipRenameCallbackEX(_dzactxEvents_ZipRenameCallbackEXEventHandler hander)
+        public void remove_ZipRenameCallbackEX(_dzactxEvents_ZipRenameCallbackEXEventHandler handler)
         {
             Monitor.Enter(this);
             try
@@ -519,7 +519,7 @@ namespace DZACTXLib
                     for (int i = 0; i < count; i++)
                     {
                         _dzactxEvents_SinkHelper helper = (_dzactxEvents_SinkHelper)this.m_aEventSinkHelpers[i];
-                        if ((helper.m_ZipRenameCallbackEXDelegate != null) && helper.m_ZipRenameCallbackEXDelegate.Equals(hander))
+                        if ((helper.m_ZipRenameCallbackEXDelegate != null) && helper.m_ZipRenameCallbackEXDelegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
