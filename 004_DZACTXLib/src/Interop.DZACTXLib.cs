@@ -35,19 +35,19 @@ namespace DZACTXLib
         /// The arguments are ref so a handler's writes, such as setting Cancel, go back to the
         /// component after the call returns.
         /// </summary>
-        public void ZipMajorStatus(ref string a, ref int b, ref int c)
+        public void ZipMajorStatus(ref string ItemName, ref int Percent, ref int Cancel)
         {
             if (this.m_ZipMajorStatusDelegate != null)
             {
-                this.m_ZipMajorStatusDelegate(ref a, ref b, ref c);
+                this.m_ZipMajorStatusDelegate(ref ItemName, ref Percent, ref Cancel);
             }
         }
 
-        public void ZipMemToMemCallback(ref int a, ref string b, ref int c, ref int d, ref int e, ref int f, ref int g, ref int h)
+        public void ZipMemToMemCallback(ref int lAction, ref string lpMemBuf, ref int pdwSize, ref int dwTotalReadL, ref int dwTotalReadH, ref int dwTotalWrittenL, ref int dwTotalWrittenH, ref int plRet)
         {
             if (this.m_ZipMemToMemCallbackDelegate != null)
             {
-                this.m_ZipMemToMemCallbackDelegate(ref a, ref b, ref c, ref d, ref e, ref f, ref g, ref h);
+                this.m_ZipMemToMemCallbackDelegate(ref lAction, ref lpMemBuf, ref pdwSize, ref dwTotalReadL, ref dwTotalReadH, ref dwTotalWrittenL, ref dwTotalWrittenH, ref plRet);
             }
         }
 
@@ -55,43 +55,43 @@ namespace DZACTXLib
         /// Same shape as ZipMemToMemCallback, but the buffer is passed as an array (SAFEARRAY) and
         /// not as a BSTR string.
         /// </summary>
-        public void ZipMemToMemCallback1(ref int a, ref Array b, ref int c, ref int d, ref int e, ref int f, ref int g, ref int h)
+        public void ZipMemToMemCallback1(ref int lAction, ref Array lpMemBuf, ref int pdwSize, ref int dwTotalReadL, ref int dwTotalReadH, ref int dwTotalWrittenL, ref int dwTotalWrittenH, ref int plRet)
         {
             if (this.m_ZipMemToMemCallback1Delegate != null)
             {
-                this.m_ZipMemToMemCallback1Delegate(ref a, ref b, ref c, ref d, ref e, ref f, ref g, ref h);
+                this.m_ZipMemToMemCallback1Delegate(ref lAction, ref lpMemBuf, ref pdwSize, ref dwTotalReadL, ref dwTotalReadH, ref dwTotalWrittenL, ref dwTotalWrittenH, ref plRet);
             }
         }
 
-        public void ZipMessageCallback(ref int a, ref int b, ref int c, ref int d, ref string e, ref string f, ref int g)
+        public void ZipMessageCallback(ref int MsgID, ref int mbType, ref int p1, ref int p2, ref string sz1, ref string sz2, ref int rc)
         {
             if (this.m_ZipMessageCallbackDelegate != null)
             {
-                this.m_ZipMessageCallbackDelegate(ref a, ref b, ref c, ref d, ref e, ref f, ref g);
+                this.m_ZipMessageCallbackDelegate(ref MsgID, ref mbType, ref p1, ref p2, ref sz1, ref sz2, ref rc);
             }
         }
 
-        public void ZipMinorStatus(ref string a, ref int b, ref int c)
+        public void ZipMinorStatus(ref string ItemName, ref int Percent, ref int Cancel)
         {
             if (this.m_ZipMinorStatusDelegate != null)
             {
-                this.m_ZipMinorStatusDelegate(ref a, ref b, ref c);
+                this.m_ZipMinorStatusDelegate(ref ItemName, ref Percent, ref Cancel);
             }
         }
 
-        public void ZipRenameCallback(ref string a, ref int b, ref int c, ref int d, ref string e, ref int f)
+        public void ZipRenameCallback(ref string ItemName, ref int iDate, ref int iTime, ref int lAttrib, ref string OrigItemName, ref int rc)
         {
             if (this.m_ZipRenameCallbackDelegate != null)
             {
-                this.m_ZipRenameCallbackDelegate(ref a, ref b, ref c, ref d, ref e, ref f);
+                this.m_ZipRenameCallbackDelegate(ref ItemName, ref iDate, ref iTime, ref lAttrib, ref OrigItemName, ref rc);
             }
         }
 
-        public void ZipRenameCallbackEX(ref string a, ref int b, ref int c, ref int d, ref string e, ref int f, ref int g, ref int h)
+        public void ZipRenameCallbackEX(ref string ItemName, ref int iDate, ref int iTime, ref int lAttrib, ref string OrigItemName, ref int lOrigSizeL, ref int lOrigSizeH, ref int rc)
         {
             if (this.m_ZipRenameCallbackEXDelegate != null)
             {
-                this.m_ZipRenameCallbackEXDelegate(ref a, ref b, ref c, ref d, ref e, ref f, ref g, ref h);
+                this.m_ZipRenameCallbackEXDelegate(ref ItemName, ref iDate, ref iTime, ref lAttrib, ref OrigItemName, ref lOrigSizeL, ref lOrigSizeH, ref rc);
             }
         }
 
