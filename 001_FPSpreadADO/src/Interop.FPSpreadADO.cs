@@ -19,7 +19,7 @@ namespace FPSpreadADO
 			// A failing result surfaces as an exception before m_ConnectionPoint is assigned. The
 			// field stays null, so a later add tries Init again.
 			this.m_ConnectionPointContainer.FindConnectionPoint(ref SourceIID, out pConnectionPoint);
-			this.m_ConnectionPoint = (IConnectionPoint) pConnectionPoint;
+			this.m_ConnectionPoint = pConnectionPoint;
 			this.m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 		/// <summary>

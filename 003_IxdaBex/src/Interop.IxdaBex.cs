@@ -38,7 +38,7 @@ namespace IxdaBex
 			62});
 			Guid iid = eventsIid;
 			this.m_ConnectionPointContainer.FindConnectionPoint(ref iid, out connectionPoint);
-			this.m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)connectionPoint;
+			this.m_ConnectionPoint = connectionPoint;
 			this.m_aEventSinkHelpers = new ArrayList();
 		}
 

@@ -302,7 +302,7 @@ namespace DZACTXLib
             // reads the first three fields as little-endian.
             Guid riid = new Guid(new byte[] { 0xe3, 0x9b, 0x11, 7, 0x6b, 0x87, 0xd1, 0x11, 0x94, 0, 0, 0xa0, 0x24, 0x8f, 0x2e, 240 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out point);
-            this.m_ConnectionPoint = (IConnectionPoint)point;
+            this.m_ConnectionPoint = point;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
