@@ -36,8 +36,7 @@ namespace IxdaBex
 			150,
 			205,
 			62});
-			Guid iid = eventsIid;
-			this.m_ConnectionPointContainer.FindConnectionPoint(ref iid, out connectionPoint);
+			this.m_ConnectionPointContainer.FindConnectionPoint(ref eventsIid, out connectionPoint);
 			this.m_ConnectionPoint = connectionPoint;
 			this.m_aEventSinkHelpers = new ArrayList();
 		}
@@ -87,9 +86,7 @@ namespace IxdaBex
 							bool isMatch;
 							if (helper.m_ButtonClickDelegate != null)
 							{
-								__clsMELTEDORWaitProgress_ButtonClickEventHandler current = helper.m_ButtonClickDelegate;
-								__clsMELTEDORWaitProgress_ButtonClickEventHandler target = handler;
-								isMatch = ((!current.Equals(target)) ? false : true);
+								isMatch = helper.m_ButtonClickDelegate.Equals(handler);
 							}
 							else
 							{
