@@ -105,7 +105,6 @@ namespace IxdaBex
 									Marshal.ReleaseComObject(this.m_ConnectionPoint);
 									this.m_ConnectionPoint = null;
 									this.m_aEventSinkHelpers = null;
-									break;
 								}
 								break;
 							}
