@@ -56,7 +56,7 @@ Namespace FtpUtility
         ''' </summary>
         Private Sub UpdateControlColors(theControl As Control, childOriginalBackColor As Color, defaultFormBackColor As Color, newHeaderBackColor As Color, theTheme As AltaLia.clsPublic.ButtonTheme)
             Dim buttonColorTable As eButtonColor
-            Dim dotNetBarColorTable As eDotNetBarStyle
+            Dim buttonStyle As eDotNetBarStyle
             Dim headerBackColor As Color
 
             Dim objGroupBox As GroupPanel
@@ -73,7 +73,7 @@ Namespace FtpUtility
 
                     ' Initialize to the default theme
                     buttonColorTable = eButtonColor.OrangeWithBackground
-                    dotNetBarColorTable = eDotNetBarStyle.Office2007
+                    buttonStyle = eDotNetBarStyle.Office2007
 
                     ' Reset on every call. Only the call that handles pnlHeader itself sees it
                     ' set, and only that panel's direct children are tested against it below.
@@ -86,7 +86,7 @@ Namespace FtpUtility
                             buttonColorTable = eButtonColor.BlueWithBackground
                         Case AltaLia.clsPublic.ButtonTheme.Gray
                             ' Gray
-                            dotNetBarColorTable = eDotNetBarStyle.Office2000
+                            buttonStyle = eDotNetBarStyle.Office2000
                         Case AltaLia.clsPublic.ButtonTheme.Orange
                             ' Orange
                             buttonColorTable = eButtonColor.OrangeWithBackground
@@ -134,10 +134,10 @@ Namespace FtpUtility
                         Case TypeOf theControl Is ButtonX
                             buttonX = CType(theControl, ButtonX)
                             buttonX.ColorTable = buttonColorTable
-                            buttonX.Style = dotNetBarColorTable
+                            buttonX.Style = buttonStyle
                             ' Theme-aware only in the Gray theme, the only one that uses
                             ' Office2000.
-                            buttonX.ThemeAware = dotNetBarColorTable = eDotNetBarStyle.Office2000
+                            buttonX.ThemeAware = buttonStyle = eDotNetBarStyle.Office2000
                         Case TypeOf theControl Is System.Windows.Forms.TabControl
                             If defaultFormBackColor <> Color.Transparent Then
                                 For Each tabPage In CType(theControl, System.Windows.Forms.TabControl).TabPages
