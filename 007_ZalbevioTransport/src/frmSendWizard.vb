@@ -232,12 +232,12 @@ Partial Friend NotInheritable Class frmSendWizard
             End If
 
         Catch ex As Exception
-            Dim ex1 As New MELTEDORException.clsException
-            If Not (String.IsNullOrEmpty(My.Settings.ApplicationName)) Then ex1.ApplicationName = My.Settings.ApplicationName
+            Dim oException As New MELTEDORException.clsException
+            If Not (String.IsNullOrEmpty(My.Settings.ApplicationName)) Then oException.ApplicationName = My.Settings.ApplicationName
             If (UseExceptionDialogs = True) Then
-                ex1.DisplayException(ex, True, MELTEDORException.ExceptionTypes.General, False, Nothing, False, Nothing)
+                oException.DisplayException(ex, True, MELTEDORException.ExceptionTypes.General, False, Nothing, False, Nothing)
             Else
-                ex1.WriteToEventLog(ex, EventLogEntryType.Error)
+                oException.WriteToEventLog(ex, EventLogEntryType.Error)
             End If
         End Try
 
@@ -396,12 +396,12 @@ Partial Friend NotInheritable Class frmSendWizard
             End If
 
         Catch ex As Exception
-            Dim ex1 As New MELTEDORException.clsException
-            If Not (String.IsNullOrEmpty(My.Settings.ApplicationName)) Then ex1.ApplicationName = My.Settings.ApplicationName
+            Dim oException As New MELTEDORException.clsException
+            If Not (String.IsNullOrEmpty(My.Settings.ApplicationName)) Then oException.ApplicationName = My.Settings.ApplicationName
             If (UseExceptionDialogs = True) Then
-                ex1.DisplayException(ex, True, MELTEDORException.ExceptionTypes.General, False, Nothing, False, Nothing)
+                oException.DisplayException(ex, True, MELTEDORException.ExceptionTypes.General, False, Nothing, False, Nothing)
             Else
-                ex1.WriteToEventLog(ex, EventLogEntryType.Error)
+                oException.WriteToEventLog(ex, EventLogEntryType.Error)
             End If
         Finally
             If System.IO.File.Exists(sTempXMLFile) Then
