@@ -74,11 +74,11 @@ Partial Friend NotInheritable Class frmSendWizard
                     If sndFilesNode IsNot Nothing Then
                         If sndFilesNode.HasAttribute("PatternFolder") Then
                             If System.IO.Directory.Exists(sndFilesNode.Attributes("PatternFolder").Value) Then
-                                txtPatternFolder.Text = DirectCast(sndFilesNode.Attributes("PatternFolder").Value, String)
+                                txtPatternFolder.Text = sndFilesNode.Attributes("PatternFolder").Value
                             End If
                         End If
                         If sndFilesNode.HasAttribute("PatternFilter") Then
-                            txtFileMask.Text = DirectCast(sndFilesNode.Attributes("PatternFilter").Value, String)
+                            txtFileMask.Text = sndFilesNode.Attributes("PatternFilter").Value
                         End If
                         If sndFilesNode.HasAttribute("DeleteLocalFiles") Then
                             chkDeleteLocalFiles.Checked = (StrComp(sndFilesNode.Attributes("DeleteLocalFiles").Value, Boolean.TrueString, CompareMethod.Text) = 0)
@@ -90,13 +90,13 @@ Partial Friend NotInheritable Class frmSendWizard
                             rdoSingleZipFile.Checked = (StrComp(sndFilesNode.Attributes("SingleZipFile").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                         End If
                         If sndFilesNode.HasAttribute("SingleZipFileName") Then
-                            txtZipFileName.Text = DirectCast(sndFilesNode.Attributes("SingleZipFileName").Value, String)
+                            txtZipFileName.Text = sndFilesNode.Attributes("SingleZipFileName").Value
                         End If
                         If sndFilesNode.HasAttribute("ZipEncrypt") Then
                             chkZipPassword.Checked = (StrComp(sndFilesNode.Attributes("ZipEncrypt").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                         End If
                         If sndFilesNode.HasAttribute("ZipPassword") Then
-                            txtZipPassword.Text = DirectCast(sndFilesNode.Attributes("ZipPassword").Value, String)
+                            txtZipPassword.Text = sndFilesNode.Attributes("ZipPassword").Value
                             If sndFilesNode.HasAttribute("EncryptedPassword") Then
                                 If StrComp(sndFilesNode.Attributes("EncryptedPassword").Value, Boolean.TrueString, CompareMethod.Text) = 0 Then
                                     txtZipPassword.Text = m_TripleDES.HexToAscii(m_TripleDES.Decrypt(txtZipPassword.Text, "KEYPART1", "KEYPART2", "KEYPART3")).Trim
@@ -141,7 +141,7 @@ Partial Friend NotInheritable Class frmSendWizard
                             subNode = DirectCast(emailSettingsNode.SelectSingleNode("SMTPSettings"), System.Xml.XmlElement)
                             If subNode IsNot Nothing Then
                                 If subNode.HasAttribute("Server") Then
-                                    txtSMTPServer.Text = DirectCast(subNode.Attributes("Server").Value, String)
+                                    txtSMTPServer.Text = subNode.Attributes("Server").Value
                                 End If
                                 If subNode.HasAttribute("Port") Then
                                     IntegerInputPort.Value = CInt(Val(subNode.Attributes("Port").Value))
@@ -153,10 +153,10 @@ Partial Friend NotInheritable Class frmSendWizard
                                     chkEnableSSL.Checked = (StrComp(subNode.Attributes("SSL").Value, Boolean.TrueString, CompareMethod.Text) = 0)
                                 End If
                                 If subNode.HasAttribute("Username") Then
-                                    txtUserName.Text = DirectCast(subNode.Attributes("Username").Value, String)
+                                    txtUserName.Text = subNode.Attributes("Username").Value
                                 End If
                                 If subNode.HasAttribute("Password") Then
-                                    txtPassword.Text = DirectCast(subNode.Attributes("Password").Value, String)
+                                    txtPassword.Text = subNode.Attributes("Password").Value
                                     If subNode.HasAttribute("EncryptedPassword") Then
                                         If StrComp(subNode.Attributes("EncryptedPassword").Value, Boolean.TrueString, CompareMethod.Text) = 0 Then
                                             txtPassword.Text = m_TripleDES.HexToAscii(m_TripleDES.Decrypt(txtPassword.Text, "KEYPART1", "KEYPART2", "KEYPART3")).Trim
@@ -180,16 +180,16 @@ Partial Friend NotInheritable Class frmSendWizard
                         End If
                         If chkUseFTP.Checked Then
                             If ftpSettingsNode.HasAttribute("ServerAddress") Then
-                                txtServerAddress.Text = "ftp://" & DirectCast(ftpSettingsNode.Attributes("ServerAddress").Value, String)
+                                txtServerAddress.Text = "ftp://" & ftpSettingsNode.Attributes("ServerAddress").Value
                             End If
                             If ftpSettingsNode.HasAttribute("TargetDirectory") Then
-                                txtTargetDirectory.Text = DirectCast(ftpSettingsNode.Attributes("TargetDirectory").Value, String)
+                                txtTargetDirectory.Text = ftpSettingsNode.Attributes("TargetDirectory").Value
                             End If
                             If ftpSettingsNode.HasAttribute("UserName") Then
-                                txtFtpUsername.Text = DirectCast(ftpSettingsNode.Attributes("UserName").Value, String)
+                                txtFtpUsername.Text = ftpSettingsNode.Attributes("UserName").Value
                             End If
                             If ftpSettingsNode.HasAttribute("Password") Then
-                                txtFtpPassword.Text = DirectCast(ftpSettingsNode.Attributes("Password").Value, String)
+                                txtFtpPassword.Text = ftpSettingsNode.Attributes("Password").Value
                                 If ftpSettingsNode.HasAttribute("EncryptedPassword") Then
                                     If StrComp(ftpSettingsNode.Attributes("EncryptedPassword").Value, Boolean.TrueString, CompareMethod.Text) = 0 Then
                                         txtFtpPassword.Text = m_TripleDES.HexToAscii(m_TripleDES.Decrypt(txtFtpPassword.Text, "KEYPART1", "KEYPART2", "KEYPART3")).Trim
