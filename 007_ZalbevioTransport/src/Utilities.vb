@@ -1,17 +1,17 @@
 Public Class Utilities
     Public Shared Function FilesWithExtension(ByVal path As String, ByVal extension As String) As String
-        Dim s As String, f As String
+        Dim fileName As String, fileList As String
         ' Path needs a trailing separator because it is joined directly to the pattern.
-        s = Dir(path & "*." & extension)
-        While s <> ""
-            f = f & "," & s
-            s = Dir()
+        fileName = Dir(path & "*." & extension)
+        While fileName <> ""
+            fileList = fileList & "," & fileName
+            fileName = Dir()
         End While
-        If f <> "" Then
+        If fileList <> "" Then
             ' Drops the comma the loop adds before the first name.
-            f = Mid$(f, 2)
+            fileList = Mid$(fileList, 2)
         End If
-        FilesWithExtension = f
+        FilesWithExtension = fileList
     End Function
 
 End Class
