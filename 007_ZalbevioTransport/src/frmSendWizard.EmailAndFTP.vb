@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class frmSendWizard
                     emailCacheFolder = GetUniqueFileName(Nothing, Nothing, Nothing)
                 End If
                 If Not Directory.Exists(emailCacheFolder) Then
-                    Dim di As DirectoryInfo = Directory.CreateDirectory(emailCacheFolder)
+                    Directory.CreateDirectory(emailCacheFolder)
                 End If
                 Dim fileName As String
                 Dim zip As New clsZip
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class frmSendWizard
                     emailCacheFolder = GetUniqueFileName(Nothing, Nothing, Nothing)
                 End If
                 If Not Directory.Exists(emailCacheFolder) Then
-                    Dim di As DirectoryInfo = Directory.CreateDirectory(emailCacheFolder)
+                    Directory.CreateDirectory(emailCacheFolder)
                 End If
                 Dim fileName As String
                 Dim zip As New clsZip
