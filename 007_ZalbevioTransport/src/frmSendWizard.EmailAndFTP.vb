@@ -107,9 +107,9 @@ Partial Friend NotInheritable Class frmSendWizard
                             ' Only the file-name part of the entry is treated as a pattern, and
                             ' the directory part must match literally. SearchTopLevelOnly means
                             ' subfolders are not searched.
-                            Dim di As String = Path.GetDirectoryName(item.Text)
+                            Dim folder As String = Path.GetDirectoryName(item.Text)
                             Dim sSearch As Microsoft.VisualBasic.FileIO.SearchOption = FileIO.SearchOption.SearchTopLevelOnly
-                            Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(di, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
+                            Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(folder, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
                             For Each file As String In ReadOnlyCollectionWildcardFiles
                                 fileName = GetZipFileName(file, zipFileNames)
                                 Dim filesToZip As List(Of String) = New List(Of String)
@@ -131,9 +131,9 @@ Partial Friend NotInheritable Class frmSendWizard
                         If File.Exists(item.Text) Then
                             filesToZip.Add(item.Text)
                         ElseIf Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("*") OrElse Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("?") Then
-                            Dim di As String = Path.GetDirectoryName(item.Text)
+                            Dim folder As String = Path.GetDirectoryName(item.Text)
                             Dim sSearch As Microsoft.VisualBasic.FileIO.SearchOption = FileIO.SearchOption.SearchTopLevelOnly
-                            Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(di, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
+                            Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(folder, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
                             For Each file As String In ReadOnlyCollectionWildcardFiles
                                 filesToZip.Add(file)
                             Next
@@ -153,9 +153,9 @@ Partial Friend NotInheritable Class frmSendWizard
                         Dim emailAttach As New Attachment(item.Text)
                         emailMessage.Message.Attachments.Add(emailAttach)
                     ElseIf Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("*") OrElse Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("?") Then
-                        Dim di As String = Path.GetDirectoryName(item.Text)
+                        Dim folder As String = Path.GetDirectoryName(item.Text)
                         Dim sSearch As Microsoft.VisualBasic.FileIO.SearchOption = FileIO.SearchOption.SearchTopLevelOnly
-                        Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(di, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
+                        Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(folder, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
                         For Each file As String In ReadOnlyCollectionWildcardFiles
                             Dim emailAttach As New Attachment(file)
                             emailMessage.Message.Attachments.Add(emailAttach)
@@ -241,9 +241,9 @@ Partial Friend NotInheritable Class frmSendWizard
                                 ftpSession.SendFiles.Add(fileName)
                             End If
                         ElseIf Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("*") OrElse Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("?") Then
-                            Dim di As String = Path.GetDirectoryName(item.Text)
+                            Dim folder As String = Path.GetDirectoryName(item.Text)
                             Dim sSearch As Microsoft.VisualBasic.FileIO.SearchOption = FileIO.SearchOption.SearchTopLevelOnly
-                            Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(di, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
+                            Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(folder, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
                             For Each file As String In ReadOnlyCollectionWildcardFiles
                                 fileName = GetZipFileName(file, zipFileNames)
                                 Dim filesToZip As List(Of String) = New List(Of String)
@@ -263,9 +263,9 @@ Partial Friend NotInheritable Class frmSendWizard
                         If File.Exists(item.Text) Then
                             filesToZip.Add(item.Text)
                         ElseIf Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("*") OrElse Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("?") Then
-                            Dim di As String = Path.GetDirectoryName(item.Text)
+                            Dim folder As String = Path.GetDirectoryName(item.Text)
                             Dim sSearch As Microsoft.VisualBasic.FileIO.SearchOption = FileIO.SearchOption.SearchTopLevelOnly
-                            Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(di, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
+                            Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(folder, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
                             For Each file As String In ReadOnlyCollectionWildcardFiles
                                 filesToZip.Add(file)
                             Next
@@ -283,9 +283,9 @@ Partial Friend NotInheritable Class frmSendWizard
                     If File.Exists(item.Text) Then
                         ftpSession.SendFiles.Add(item.Text)
                     ElseIf Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("*") OrElse Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text).Contains("?") Then
-                        Dim di As String = Path.GetDirectoryName(item.Text)
+                        Dim folder As String = Path.GetDirectoryName(item.Text)
                         Dim sSearch As Microsoft.VisualBasic.FileIO.SearchOption = FileIO.SearchOption.SearchTopLevelOnly
-                        Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(di, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
+                        Dim ReadOnlyCollectionWildcardFiles = Microsoft.VisualBasic.FileIO.FileSystem.GetFiles(folder, sSearch, {Microsoft.VisualBasic.FileIO.FileSystem.GetName(item.Text)})
                         For Each file As String In ReadOnlyCollectionWildcardFiles
                             ftpSession.SendFiles.Add(file)
                         Next
