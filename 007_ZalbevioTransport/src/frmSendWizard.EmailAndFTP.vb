@@ -168,7 +168,6 @@ Partial Friend NotInheritable Class frmSendWizard
             toList = toList.Replace(",", ";")
 
             Dim emailAddresses = toList.Split(";")
-            Dim invalidEmailAddresses As New ArrayList
             'If there is anything in the text box, then add the email addresses.
             If Not String.IsNullOrEmpty(toList.Replace(";", String.Empty)) Then
                 For Each addr In emailAddresses

@@ -302,8 +302,6 @@ Partial Friend NotInheritable Class frmSendWizard
             Dim sw As System.IO.StringWriter
             sw = New System.IO.StringWriter
             Dim xw As Xml.XmlTextWriter = New Xml.XmlTextWriter(sw)
-            Dim xfrag As Xml.XmlDocumentFragment
-            xfrag = configXML.CreateDocumentFragment()
             xw.WriteStartDocument()
 
             xw.WriteStartElement("SendConfig")
