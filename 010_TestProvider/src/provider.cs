@@ -67,7 +67,7 @@ namespace TestProvider
                 if (variantList.Count == 0)
                     return null;
                 else
-                    return (Variant)variantList[variantList.Count - 1];
+                    return variantList[variantList.Count - 1];
             }
         }
 
@@ -262,7 +262,7 @@ namespace TestProvider
                 if (questionList.Count == 0)
                     return null;
                 else
-                    return (Question)questionList[questionList.Count - 1];
+                    return questionList[questionList.Count - 1];
             }
             // Unlike the getter, setting this on an empty list throws ArgumentOutOfRangeException.
             set
