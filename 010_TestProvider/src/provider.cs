@@ -73,13 +73,11 @@ namespace TestProvider
 
         public void AppendVariant()
         {
-            Variant newVariant = new Variant();
-            variantList.Add(newVariant);
+            variantList.Add(new Variant());
         }
         public void AppendVariant(string name)
         {
-            Variant newVariant = new Variant(name);
-            variantList.Add(newVariant);
+            variantList.Add(new Variant(name));
         }
         public void RemoveVariant(string name)
         {
@@ -124,7 +122,6 @@ namespace TestProvider
 
         public static TestProvider LoadFromFile(string fileName)
         {
-            TestProvider aTestProvider = null;
             using (FileStream input = File.Open(fileName, FileMode.Open))
             {
                 BinaryFormatter aBinaryFormatter = new BinaryFormatter();
@@ -133,9 +130,8 @@ namespace TestProvider
                 // types, arrays of them and this assembly's own types.
                 aBinaryFormatter.Binder = new TestProviderBinder();
                 GZipStream aGZipStream = new GZipStream(input, CompressionMode.Decompress);
-                aTestProvider = (TestProvider)aBinaryFormatter.Deserialize(aGZipStream);
+                return (TestProvider)aBinaryFormatter.Deserialize(aGZipStream);
             }
-            return aTestProvider;
         }
 
         public void Extract(string path)
@@ -272,8 +268,7 @@ namespace TestProvider
         }
         public void AppendQuestion()
         {
-            Question newQuestion = new Question();
-            questionList.Add(newQuestion);
+            questionList.Add(new Question());
         }
         public void RemoveQuestion(int index)
         {
