@@ -243,7 +243,7 @@ namespace TestEditor.UIComponents
 			{
 				if (openFileDialog != null)
 				{
-					((IDisposable)openFileDialog).Dispose();
+					openFileDialog.Dispose();
 				}
 			}
 		}
@@ -271,7 +271,7 @@ namespace TestEditor.UIComponents
 			{
 				if (openFileDialog != null)
 				{
-					((IDisposable)openFileDialog).Dispose();
+					openFileDialog.Dispose();
 				}
 			}
 		}
