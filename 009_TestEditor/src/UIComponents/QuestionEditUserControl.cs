@@ -208,7 +208,7 @@ namespace TestEditor.UIComponents
 				this.mainRichTextBox.SelectionCharOffset *= (super ? 1 : -1);
 			}
 		}
-		private void setAligment(HorizontalAlignment align)
+		private void setAlignment(HorizontalAlignment align)
 		{
 			if (this.mainRichTextBox.SelectionFont != null && !this.dontChangeSelection)
 			{
@@ -341,21 +341,21 @@ namespace TestEditor.UIComponents
 			this.leftAligmentToolStripButton.Checked = true;
 			this.centerAligmentToolStripButton.Checked = false;
 			this.rightAligmentToolStripButton.Checked = false;
-			this.setAligment(HorizontalAlignment.Left);
+			this.setAlignment(HorizontalAlignment.Left);
 		}
 		private void centerAligmentToolStripButton_Click(object sender, EventArgs e)
 		{
 			this.leftAligmentToolStripButton.Checked = false;
 			this.centerAligmentToolStripButton.Checked = true;
 			this.rightAligmentToolStripButton.Checked = false;
-			this.setAligment(HorizontalAlignment.Center);
+			this.setAlignment(HorizontalAlignment.Center);
 		}
 		private void rightAligmentToolStripButton_Click(object sender, EventArgs e)
 		{
 			this.leftAligmentToolStripButton.Checked = false;
 			this.centerAligmentToolStripButton.Checked = false;
 			this.rightAligmentToolStripButton.Checked = true;
-			this.setAligment(HorizontalAlignment.Right);
+			this.setAlignment(HorizontalAlignment.Right);
 		}
 		private void insertImageToolStripButton_Click(object sender, EventArgs e)
 		{
