@@ -110,7 +110,7 @@ namespace TestEditor.UIComponents
 			{
 			}
 		}
-		private void changeFontStyle(FontStyle style, bool change)
+		private void changeFontStyle(FontStyle style, bool enable)
 		{
 			// SelectionFont is null when the selection mixes fonts, so style toggles do nothing on
 			// mixed selections.
@@ -118,7 +118,7 @@ namespace TestEditor.UIComponents
 			{
 				Font selectionFont = this.mainRichTextBox.SelectionFont;
 				FontStyle fontStyle = this.mainRichTextBox.SelectionFont.Style;
-				if (!change)
+				if (!enable)
 				{
 					// Only the given flag is cleared or set. For example, clearing Bold on
 					// Bold|Italic leaves Italic.
@@ -232,9 +232,9 @@ namespace TestEditor.UIComponents
 					// clipboard and Paste puts it at the caret. This replaces whatever the
 					// clipboard held. The clipboard takes a copy, so the image and its file are
 					// released after the paste.
-					using (Image dataObject = Image.FromFile(openFileDialog.FileName))
+					using (Image image = Image.FromFile(openFileDialog.FileName))
 					{
-						Clipboard.SetDataObject(dataObject, true);
+						Clipboard.SetDataObject(image, true);
 						this.mainRichTextBox.Paste();
 					}
 				}
