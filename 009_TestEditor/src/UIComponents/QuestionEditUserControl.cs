@@ -281,8 +281,7 @@ namespace TestEditor.UIComponents
 			FontFamily[] families = FontFamily.Families;
 			for (int i = 0; i < families.Length; i++)
 			{
-				FontFamily fontFamily = families[i];
-				this.fontToolStripComboBox.Items.Add(fontFamily.Name);
+				this.fontToolStripComboBox.Items.Add(families[i].Name);
 			}
 			// The list is sorted, so index 0 is the first name alphabetically. This raises
 			// SelectedIndexChanged, which applies that family to the current selection.
