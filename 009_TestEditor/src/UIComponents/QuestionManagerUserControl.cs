@@ -55,13 +55,13 @@ namespace TestEditor.UIComponents
         }
 
         /// <summary>
-        /// Always removes the last item, since numbers are positional; index becomes the shown
+        /// Always removes the last item, since numbers are positional; number becomes the shown
         /// text, so passing 2 shows question "2", and 0 or less shows "0".
         /// </summary>
-        public void DeleteItemInComboBox(int index)
+        public void DeleteItemInComboBox(int number)
         {
             currentQuestionToolStripComboBox.Items.RemoveAt(currentQuestionToolStripComboBox.Items.Count - 1);
-            currentQuestionToolStripComboBox.Text = index > 0 ? index.ToString() : ("0");
+            currentQuestionToolStripComboBox.Text = number > 0 ? number.ToString() : ("0");
         }
 
         private void appendQuestion()
