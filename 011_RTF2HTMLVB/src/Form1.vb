@@ -428,10 +428,10 @@ Public Class Form1
     End Sub 'cmdview_Click
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim fmlys As FontFamily() = FontFamily.Families
+        Dim families As FontFamily() = FontFamily.Families
         Dim i As Integer
         For i = 0 To FontFamily.Families.GetLength(0) - 1
-            cmbfont.Items.Add(fmlys(i).Name)
+            cmbfont.Items.Add(families(i).Name)
         Next i
 
         Dim j As Integer
@@ -440,12 +440,12 @@ Public Class Form1
             cmbsize.Items.Add(j)
         Next j
         cmbsize.SelectedText = "12"
-        Dim pth As String = Application.StartupPath
+        Dim folder As String = Application.StartupPath
         ' Ensures a separator before the file name whatever form StartupPath takes.
-        If Not pth.EndsWith(IO.Path.DirectorySeparatorChar) Then
-            pth = pth & IO.Path.DirectorySeparatorChar
+        If Not folder.EndsWith(IO.Path.DirectorySeparatorChar) Then
+            folder = folder & IO.Path.DirectorySeparatorChar
         End If
-        rtf1.LoadFile(pth & "ReadMe.rtf")
+        rtf1.LoadFile(folder & "ReadMe.rtf")
         cmdrtf.BackColor = ColorTranslator.FromOle(&HE0E0E0)
         cmdHTML.BackColor = SystemColors.ButtonFace
         cmdview.BackColor = SystemColors.ButtonFace
