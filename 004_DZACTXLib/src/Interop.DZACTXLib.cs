@@ -138,15 +138,15 @@ namespace DZACTXLib
                 // Each registered handler gets its own sink helper and its own Advise cookie. With
                 // three handlers the component calls three sinks, and each sink forwards only to
                 // the one delegate set on it.
-                _dzactxEvents_SinkHelper obj2 = new _dzactxEvents_SinkHelper();
+                _dzactxEvents_SinkHelper helper = new _dzactxEvents_SinkHelper();
                 int pdwCookie = 0;
                 // Advise runs before the handler is stored. An event that arrives in between
                 // reaches a helper whose delegate is still null and is ignored by the null check
                 // in the sink method.
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMajorStatusDelegate = handler;
-                this.m_aEventSinkHelpers.Add(obj2);
+                this.m_ConnectionPoint.Advise(helper, out pdwCookie);
+                helper.m_dwCookie = pdwCookie;
+                helper.m_ZipMajorStatusDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
@@ -163,12 +163,12 @@ namespace DZACTXLib
                 {
                     this.Init();
                 }
-                _dzactxEvents_SinkHelper obj2 = new _dzactxEvents_SinkHelper();
+                _dzactxEvents_SinkHelper helper = new _dzactxEvents_SinkHelper();
                 int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMemToMemCallbackDelegate = handler;
-                this.m_aEventSinkHelpers.Add(obj2);
+                this.m_ConnectionPoint.Advise(helper, out pdwCookie);
+                helper.m_dwCookie = pdwCookie;
+                helper.m_ZipMemToMemCallbackDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
@@ -185,12 +185,12 @@ namespace DZACTXLib
                 {
                     this.Init();
                 }
-                _dzactxEvents_SinkHelper obj2 = new _dzactxEvents_SinkHelper();
+                _dzactxEvents_SinkHelper helper = new _dzactxEvents_SinkHelper();
                 int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMemToMemCallback1Delegate = handler;
-                this.m_aEventSinkHelpers.Add(obj2);
+                this.m_ConnectionPoint.Advise(helper, out pdwCookie);
+                helper.m_dwCookie = pdwCookie;
+                helper.m_ZipMemToMemCallback1Delegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
@@ -207,12 +207,12 @@ namespace DZACTXLib
                 {
                     this.Init();
                 }
-                _dzactxEvents_SinkHelper obj2 = new _dzactxEvents_SinkHelper();
+                _dzactxEvents_SinkHelper helper = new _dzactxEvents_SinkHelper();
                 int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMessageCallbackDelegate = handler;
-                this.m_aEventSinkHelpers.Add(obj2);
+                this.m_ConnectionPoint.Advise(helper, out pdwCookie);
+                helper.m_dwCookie = pdwCookie;
+                helper.m_ZipMessageCallbackDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
@@ -229,12 +229,12 @@ namespace DZACTXLib
                 {
                     this.Init();
                 }
-                _dzactxEvents_SinkHelper obj2 = new _dzactxEvents_SinkHelper();
+                _dzactxEvents_SinkHelper helper = new _dzactxEvents_SinkHelper();
                 int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipMinorStatusDelegate = handler;
-                this.m_aEventSinkHelpers.Add(obj2);
+                this.m_ConnectionPoint.Advise(helper, out pdwCookie);
+                helper.m_dwCookie = pdwCookie;
+                helper.m_ZipMinorStatusDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
@@ -251,12 +251,12 @@ namespace DZACTXLib
                 {
                     this.Init();
                 }
-                _dzactxEvents_SinkHelper obj2 = new _dzactxEvents_SinkHelper();
+                _dzactxEvents_SinkHelper helper = new _dzactxEvents_SinkHelper();
                 int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipRenameCallbackDelegate = handler;
-                this.m_aEventSinkHelpers.Add(obj2);
+                this.m_ConnectionPoint.Advise(helper, out pdwCookie);
+                helper.m_dwCookie = pdwCookie;
+                helper.m_ZipRenameCallbackDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
@@ -273,12 +273,12 @@ namespace DZACTXLib
                 {
                     this.Init();
                 }
-                _dzactxEvents_SinkHelper obj2 = new _dzactxEvents_SinkHelper();
+                _dzactxEvents_SinkHelper helper = new _dzactxEvents_SinkHelper();
                 int pdwCookie = 0;
-                this.m_ConnectionPoint.Advise(obj2, out pdwCookie);
-                obj2.m_dwCookie = pdwCookie;
-                obj2.m_ZipRenameCallbackEXDelegate = handler;
-                this.m_aEventSinkHelpers.Add(obj2);
+                this.m_ConnectionPoint.Advise(helper, out pdwCookie);
+                helper.m_dwCookie = pdwCookie;
+                helper.m_ZipRenameCallbackEXDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
