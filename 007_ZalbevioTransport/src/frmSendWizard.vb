@@ -186,15 +186,15 @@ Partial Friend NotInheritable Class frmSendWizard
                                 txtTargetDirectory.Text = ftpSettingsNode.Attributes("TargetDirectory").Value
                             End If
                             If ftpSettingsNode.HasAttribute("UserName") Then
-                                txtFtpUsername.Text = ftpSettingsNode.Attributes("UserName").Value
+                                txtFTPUsername.Text = ftpSettingsNode.Attributes("UserName").Value
                             End If
                             If ftpSettingsNode.HasAttribute("Password") Then
-                                txtFtpPassword.Text = ftpSettingsNode.Attributes("Password").Value
+                                txtFTPPassword.Text = ftpSettingsNode.Attributes("Password").Value
                                 If ftpSettingsNode.HasAttribute("EncryptedPassword") Then
                                     If StrComp(ftpSettingsNode.Attributes("EncryptedPassword").Value, Boolean.TrueString, CompareMethod.Text) = 0 Then
-                                        txtFtpPassword.Text = m_TripleDES.HexToAscii(m_TripleDES.Decrypt(txtFtpPassword.Text, "KEYPART1", "KEYPART2", "KEYPART3")).Trim
-                                        If InStr(txtFtpPassword.Text, Microsoft.VisualBasic.ControlChars.NullChar) > 0 Then
-                                            txtFtpPassword.Text = txtFtpPassword.Text.Substring(0, txtFtpPassword.Text.IndexOf(Microsoft.VisualBasic.ControlChars.NullChar))
+                                        txtFTPPassword.Text = m_TripleDES.HexToAscii(m_TripleDES.Decrypt(txtFTPPassword.Text, "KEYPART1", "KEYPART2", "KEYPART3")).Trim
+                                        If InStr(txtFTPPassword.Text, Microsoft.VisualBasic.ControlChars.NullChar) > 0 Then
+                                            txtFTPPassword.Text = txtFTPPassword.Text.Substring(0, txtFTPPassword.Text.IndexOf(Microsoft.VisualBasic.ControlChars.NullChar))
                                         End If
                                     End If
                                 End If
@@ -361,10 +361,10 @@ Partial Friend NotInheritable Class frmSendWizard
             If chkUseFTP.Checked Then
                 xw.WriteAttributeString("ServerAddress", txtServerAddress.Text.ToLower.Replace("ftp://", String.Empty))
                 xw.WriteAttributeString("TargetDirectory", txtTargetDirectory.Text)
-                xw.WriteAttributeString("UserName", txtFtpUsername.Text)
-                If Not String.IsNullOrEmpty(txtFtpPassword.Text) Then
+                xw.WriteAttributeString("UserName", txtFTPUsername.Text)
+                If Not String.IsNullOrEmpty(txtFTPPassword.Text) Then
                     xw.WriteAttributeString("EncryptedPassword", True.ToString)
-                    xw.WriteAttributeString("Password", m_TripleDES.Encrypt(EightBytes(txtFtpPassword.Text.Trim, True), "KEYPART1", "KEYPART2", "KEYPART3"))
+                    xw.WriteAttributeString("Password", m_TripleDES.Encrypt(EightBytes(txtFTPPassword.Text.Trim, True), "KEYPART1", "KEYPART2", "KEYPART3"))
                 End If
 
                 xw.WriteAttributeString("TransferType", cbTransferType.SelectedIndex.ToString)
